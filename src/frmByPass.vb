@@ -1,0 +1,6 @@
+''' <summary>
+''' Its designer setup makes it borderless, fully transparent and absent from the taskbar.
+''' </summary>
+Public Class frmByPass
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Designer part sets everything; the wait message is the window caption.
+''' </summary>
+Public Class frmInitializeTimer
+
+End Class
