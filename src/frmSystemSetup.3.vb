@@ -28,7 +28,7 @@ Partial Public Class frmSystemSetup
             Dim TimerDataSet As DataSet = New DataSet()
             TimerDataSet.ReadXml(xmlFileReader_Timer)
             cbRainGauge.Items.Clear()
-            Dim trows As Integer = TimerDataSet.Tables(0).Rows.Count
+            Dim trows As Integer = If(TimerDataSet.Tables.Count > 0, TimerDataSet.Tables(0).Rows.Count, 0)
             For i As Integer = 0 To trows - 1
                 ' Column 0 holds the timer name. The list must be filled before the saved name is
                 ' assigned to SelectedItem, or the selection does not take.
@@ -47,7 +47,7 @@ Partial Public Class frmSystemSetup
             ' below, from SelectedWeatherApplication to RainGaugeTimer. Reordering or inserting an
             ' element shifts every index here and in the rain gauge handlers.
             TextBox1.Text = SystemSetupDataset.Tables(0).Rows(0)(0)
-            DateTimePicker1.Text = SystemSetupDataset.Tables(0).Rows(0)(1)
+            DateTimePicker1.Value = SystemSetupDataset.Tables(0).Rows(0)(1)
             ' Column 1 is EventTime, the date the group shift is measured from.
             FirstDate = (SystemSetupDataset.Tables(0).Rows(0)(1))
             Dim SecondDate As String = Today.Date.ToString
@@ -55,7 +55,7 @@ Partial Public Class frmSystemSetup
             ' This is the number of whole days from the saved EventTime date to today. For
             ' example, a date saved three days ago gives 3. The last two arguments only affect
             ' week intervals, not "d".
-            Dim difference As Integer = DateDiff("d", SFirstDate, SecondDate, 1, 1)
+            Dim difference As Integer = DateDiff("d", SFirstDate, SecondDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
             Dim countdown As Integer = difference
             CheckBox_EnableSchedule.Checked = SystemSetupDataset.Tables(0).Rows(0)(2)
             CheckBox_Startwithwindows.Checked = SystemSetupDataset.Tables(0).Rows(0)(3)

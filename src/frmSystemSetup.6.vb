@@ -1371,4 +1371,29 @@ Partial Public Class frmSystemSetup
 
     End Sub
 
+    ''' <summary>
+    ''' Adds the water the new run times apply (GrossRunTime minutes / 60 * PrecipitationRate) to each
+    ''' station's balance, capped at RzDepth, and appends that row to the timer's MB.csv in the layout of
+    ''' the balance row above, with the water used in the last eight fields. The next day's run starts
+    ''' from this row's final balances.
+    ''' </summary>
+    Public Sub UpDateMB(ByVal timer As String, ByVal PrecipitationRate() As Decimal, ByVal GrossRunTime() As Decimal, ByVal runtimeold() As Decimal, ByVal mbinitial() As Decimal, ByVal path As String, ByVal RzDepth() As Decimal, ByVal WaterUsed() As Decimal)
+        Dim row As String = Format(Date.Now, "MM/dd/yyyy")
+        For iStation As Integer = 1 To 8
+            ' GrossRunTime is 0-based, the other arrays 1-based. ETC and rain were taken off in the
+            ' balance row, so they are 0 here.
+            Dim mbfinal As Decimal = mbinitial(iStation) + GrossRunTime(iStation - 1) / 60 * PrecipitationRate(iStation)
+            If mbfinal > RzDepth(iStation) Then
+                mbfinal = RzDepth(iStation)
+            End If
+            row = row & "," & mbinitial(iStation) & ",0,0," & GrossRunTime(iStation - 1) & "," & mbfinal
+        Next
+        For iStation As Integer = 1 To 8
+            row = row & "," & Format(WaterUsed(iStation), "0.00")
+        Next
+        Dim objWriter As New StreamWriter(path & "\" & timer & "MB.csv", True)
+        objWriter.WriteLine(row)
+        objWriter.Close()
+    End Sub
+
 End Class

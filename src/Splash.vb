@@ -1,0 +1,6 @@
+''' <summary>
+''' Splash screen shown by My.Application while the main form loads; it carries the product name.
+''' </summary>
+Public Class Splash
+
+End Class
