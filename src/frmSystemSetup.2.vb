@@ -25,6 +25,24 @@ Partial Public Class frmSystemSetup
         End Try
     End Sub
 
+    Private Sub btnWeatherAccess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWeatherAccess.Click
+        Dim appPathName As String = TextBox1.Text
+
+        Try
+            ' Runs the chosen program as the daily run does, with the argument "i", and waits for it
+            ' to write data.txt in its own folder.
+            Dim proc As Process = Process.Start(appPathName, "i")
+            proc.WaitForExit()
+            proc.Close()
+            Dim oReader As New System.IO.StreamReader(System.IO.Path.GetDirectoryName(appPathName) + "\data.txt")
+            MessageBox.Show(oReader.ReadLine(), "Weather Access")
+            oReader.Close()
+        Catch err As Exception
+            MessageBox.Show(err.Message, "Weather Access Error")
+            Main1.WriteLogFile(" ERROR: " + err.Message)
+        End Try
+    End Sub
+
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         ' The settings file is written next to the running executable and is overwritten on every
@@ -85,7 +103,7 @@ Partial Public Class frmSystemSetup
         Dim Version As String = Application.ProductVersion
 
         startupfolder = Environment.GetFolderPath(Environment.SpecialFolder.Startup)
-        files = System.IO.Directory.GetFiles(startupfolder, SearchPattern)
+        If startupfolder <> "" Then files = System.IO.Directory.GetFiles(startupfolder, SearchPattern)
 
         Dim key As Microsoft.Win32.RegistryKey
 

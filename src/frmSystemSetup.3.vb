@@ -253,6 +253,7 @@ Partial Public Class frmSystemSetup
 
         If stimer = "" Then
             MsgBox("No timer has been selected and saved for the tipping bucket rain gauge")
+            SystemSetupxmlFileReader.Close()
             Exit Sub
         End If
 

@@ -60,3 +60,61 @@ Public Class MessageBoxes
         clock.Dispose()
     End Sub
 End Class
+
+''' <summary>
+''' A socat pseudo-terminal pair with the timer device stand-in on one end; the program's end is
+''' Port. Output holds what the device printed: each frame it read and each answer.
+''' </summary>
+Public Class TimerLine
+    Implements IDisposable
+    Public Const Port As String = "/tmp/ets-test-timer"
+    Private ReadOnly socat, device As Process
+    Private ReadOnly printed As New Text.StringBuilder()
+
+    Public Sub New(ByVal tips As Integer, Optional ByVal withDevice As Boolean = True)
+        socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Port & " pty,raw,echo=0,link=" & Port & "-device") With {.UseShellExecute = False})
+        Dim waited As Integer = 0
+        Do Until File.Exists(Port & "-device") OrElse waited > 100
+            Threading.Thread.Sleep(50)
+            waited += 1
+        Loop
+        If Not withDevice Then Return
+        Dim exe As String = Path.GetFullPath(Path.Combine(ProgramFolder.Dir, "../../../../stubs/TimerDevice/bin/Debug/net48/TimerDevice.exe"))
+        device = New Process()
+        device.StartInfo = New ProcessStartInfo("mono", """" & exe & """ " & Port & "-device " & tips) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        AddHandler device.OutputDataReceived, Sub(sender, e)
+                                                  SyncLock printed
+                                                      printed.AppendLine(e.Data)
+                                                  End SyncLock
+                                              End Sub
+        device.Start()
+        device.BeginOutputReadLine()
+        WaitFor("timer device on")
+    End Sub
+
+    Public ReadOnly Property Output As String
+        Get
+            SyncLock printed
+                Return printed.ToString()
+            End SyncLock
+        End Get
+    End Property
+
+    ''' <summary>Waits up to 20 seconds for the device to print the text.</summary>
+    Public Sub WaitFor(ByVal text As String)
+        Dim waited As Integer = 0
+        Do Until Output.Contains(text) OrElse waited > 400
+            Threading.Thread.Sleep(50)
+            waited += 1
+        Loop
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p As Process In {device, socat}
+            If p IsNot Nothing AndAlso Not p.HasExited Then
+                p.Kill()
+                p.WaitForExit()
+            End If
+        Next
+    End Sub
+End Class
