@@ -215,6 +215,11 @@ Public Class frmAddNewTimer
 
         End With 'close instance of XML writing class
 
+        ' The daily run reads the last row of <ID>MB.csv beside the TS.xml: the date, five fields per
+        ' station (initial, ETC, rain, run time, final balance) and eight water-used fields. The
+        ' timer starts with every balance at 0.
+        File.WriteAllLines(loc & "\" & str & "MB.csv", {Format(Date.Now, "MM/dd/yyyy") & String.Concat(Enumerable.Repeat(",0", 48))})
+
     End Sub
 
 

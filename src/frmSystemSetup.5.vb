@@ -417,6 +417,7 @@ Partial Public Class frmSystemSetup
         ' if the program is running then setting up the timers is going to happen once
         'or 3 times the number of the timer according to how many program will be set up 
 
+        frmInitializeTimer.Show()
         Try
             'open the port 
             'create byte array of data
@@ -497,6 +498,7 @@ Partial Public Class frmSystemSetup
                 pastWriter.Close()
             End If
         End Try
+        frmInitializeTimer.Close()
 
     End Sub
 
