@@ -28,6 +28,7 @@ Partial Public Class frmSystemSetup
         reader = XmlReader.Create(myDir + "\SystemSetup.xml", New XmlReaderSettings())
         DS = New DataSet
         DS.ReadXml(reader)
+        reader.Close()
         ' The gauge address is column 10 of the first row. It must hold at least six hex digits,
         ' or the Substring calls below throw into the Catch.
         PollAddress = DS.Tables(0).Rows(0).Item(10)
@@ -174,6 +175,7 @@ Partial Public Class frmSystemSetup
         reader = XmlReader.Create(myDir + "\SystemSetup.xml", New XmlReaderSettings())
         DS = New DataSet
         DS.ReadXml(reader)
+        reader.Close()
         PollAddress = DS.Tables(0).Rows(0).Item(10)
 
         If (File.Exists(myDir + "\XMLFiles\Timers.xml")) Then
@@ -396,6 +398,7 @@ Partial Public Class frmSystemSetup
         reader = XmlReader.Create(myDir + "\SystemSetup.xml", New XmlReaderSettings())
         DS = New DataSet
         DS.ReadXml(reader)
+        reader.Close()
         ' The timer address and port come from columns 4 and 5, not the gauge address in column
         ' 10.
         PollAddress = DS.Tables(0).Rows(0).Item(4)

@@ -71,6 +71,9 @@ Public Class SerialJobTests
             setup.GetRainData(data)
             ' 100 tips of 0.2 is 20; (20 - 5) * 80 / 100 is 12.
             Assert.Equal({20D, 12D}, data)
+            ' SystemSetup.xml is not left open: saving the setup again works.
+            ProgramFolder.ClickOn(setup.Button1)
+            Assert.EndsWith("System Setup saved!", boxes.All)
         End Using
     End Sub
 

@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What the tests share: the program's folder, a clean start for every test, and an answer to each
 ''' message box the program opens.
