@@ -31,10 +31,8 @@ Public Class DailyRunTests
         stations.Save(ProgramFolder.FilePath("0A1B2CTS.xml"))
 
         Dim helper As New TimerManagerHelper()
-        helper.AddGroup("Lawn")
-        Dim lawn As GroupProperties = helper.GetGroupByName("Lawn")
+        Dim lawn As GroupProperties = ProgramFolder.AddLawn(helper, "0A1B2C")
         lawn.EnableGroup = "1"
-        lawn.TimerIDs = "0A1B2C"
         lawn.Weekly = True
         lawn.Sun = "1" : lawn.Mon = "1" : lawn.Tue = "1" : lawn.Wed = "1" : lawn.Thu = "1" : lawn.Fri = "1" : lawn.Sat = "1"
         lawn.StartHr = 5

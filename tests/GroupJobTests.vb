@@ -74,10 +74,7 @@ Public Class GroupJobTests
     Public Sub DeleteGroupRemovesItAndFreesItsTimers()
         Using boxes As New MessageBoxes(DialogResult.Yes)
             helper.AddTimer("0A1B2C", "Front", "ttyETS")
-            helper.AddGroup("Lawn")
-            Dim lawn As GroupProperties = helper.GetGroupByName("Lawn")
-            lawn.TimerIDs = "0A1B2C"
-            helper.UpdateGroupByName("Lawn", lawn)
+            ProgramFolder.AddLawn(helper, "0A1B2C")
             Dim form As New frmDeleteGroup()
             form.Show()
             ProgramFolder.ClickOn(form.btnDeleteGroup)

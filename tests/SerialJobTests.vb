@@ -102,10 +102,7 @@ Public Class SerialJobTests
         Using line As New TimerLine(0), boxes As New MessageBoxes(DialogResult.Yes)
             helper.AddTimer("0A1B2C", "Front", TimerLine.Port)
             helper.AddTimer("0D0E0F", "Back", TimerLine.Port)
-            helper.AddGroup("Lawn")
-            Dim lawn As GroupProperties = helper.GetGroupByName("Lawn")
-            lawn.TimerIDs = "0A1B2C"
-            helper.UpdateGroupByName("Lawn", lawn)
+            ProgramFolder.AddLawn(helper, "0A1B2C")
             ' frmClearThisGroup clears the group picked in the Edit Existing Group window.
             Dim pick As frmEditGroup = WindowsApplication1.My.MyProject.Forms.frmEditGroup
             pick.Show()

@@ -21,6 +21,15 @@ Public Class ProgramFolder
         Next
     End Sub
 
+    ''' <summary>Adds group Lawn listing the timers, as Add New Group and the group editor do.</summary>
+    Public Shared Function AddLawn(ByVal helper As TimerManagerHelper, ByVal timerIds As String) As GroupProperties
+        helper.AddGroup("Lawn")
+        Dim lawn As GroupProperties = helper.GetGroupByName("Lawn")
+        lawn.TimerIDs = timerIds
+        helper.UpdateGroupByName("Lawn", lawn)
+        Return lawn
+    End Function
+
     ''' <summary>Raises Click as a user's click does, also on a hidden or disabled button.</summary>
     Public Shared Sub ClickOn(ByVal button As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})

@@ -47,10 +47,7 @@ Public Class TimerJobTests
     Public Sub DeleteTimerIsRefusedWhileAGroupListsItAndDeletesItAfter()
         Using boxes As New MessageBoxes(DialogResult.Yes)
             helper.AddTimer("0A1B2C", "Front", "ttyETS")
-            helper.AddGroup("Lawn")
-            Dim lawn As GroupProperties = helper.GetGroupByName("Lawn")
-            lawn.TimerIDs = "0A1B2C"
-            helper.UpdateGroupByName("Lawn", lawn)
+            Dim lawn As GroupProperties = ProgramFolder.AddLawn(helper, "0A1B2C")
 
             Dim form As New frmDeleteTimer()
             form.Show()
