@@ -96,7 +96,7 @@ Partial Public Class frmSystemSetup
                     Dim SelectedGroupsDataset As DataSet = New DataSet()
                     SelectedGroupsDataset.ReadXml(xmlFileReader_Group)
 
-                    Dim rows As Integer = SelectedGroupsDataset.Tables(0).Rows.Count
+                    Dim rows As Integer = If(SelectedGroupsDataset.Tables.Count > 0, SelectedGroupsDataset.Tables(0).Rows.Count, 0)
 
 
                     For i As Integer = 0 To rows - 1

@@ -4,14 +4,26 @@ Public Class StartAndSetupTests
     End Sub
 
     <Fact>
-    Public Sub StartLoadsTheSetupAndLogsItAlsoWithEveryTimerDeleted()
-        ' An empty TimersList, as deleting the last timer leaves it.
-        Assert.Empty(New TimerManagerHelper().GetAvailableTimers())
-        Dim main As New Main1()
-        main.Show()
-        main.Close()
+    Public Sub StartLoadsTheSetupAndLogsItAlsoWithEveryTimerAndGroupDeleted()
+        ' Empty lists, as deleting the last timer and the last group leaves them.
+        Dim helper As New TimerManagerHelper()
+        Assert.Empty(helper.GetAvailableTimers())
+        Assert.Empty(helper.GetAvailableGroups())
+        ' The first start writes the setup; the second, days after its saved date, shifts the groups.
+        For Each start As Integer In {1, 2}
+            Dim main As New Main1()
+            main.Show()
+            main.Close()
+        Next
         Assert.True(File.Exists(ProgramFolder.FilePath("SystemSetup.xml")))
-        Assert.Matches("^\d\d/\d\d/\d{4} \d\d:\d\d:\d\d ET Standard started, System Setup loaded$", File.ReadAllLines(ProgramFolder.FilePath("ET1_Log.txt")).Last())
+        Dim logged() As String = File.ReadAllLines(ProgramFolder.FilePath("ET1_Log.txt"))
+        Assert.Equal(2, logged.Length)
+        Assert.All(logged, Sub(line) Assert.Matches("^\d\d/\d\d/\d{4} \d\d:\d\d:\d\d ET Standard started, System Setup loaded$", line))
+        ' Groups.xml keeps its list, so a group can still be added.
+        Using boxes As New MessageBoxes()
+            Call New TimerManagerHelper().AddGroup("Lawn")
+        End Using
+        Assert.Equal({"Lawn"}, New TimerManagerHelper().GetAvailableGroups())
     End Sub
 
     <Fact>
