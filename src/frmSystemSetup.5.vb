@@ -377,7 +377,7 @@ Partial Public Class frmSystemSetup
 #End Region
 
 #Region "Initialize the Timer"
-    Public Sub InitializeTimer()
+    Public Sub InitializeTimer(ByVal TimerID As String, ByVal TimerPort As String)
 
         'Function to reset the sensor's Address and the port serail
         'Step 1: read the sensor id (5 address) from the database gievn by the user
@@ -387,22 +387,13 @@ Partial Public Class frmSystemSetup
 
         'pass the address of the sensor so that we can pic or specify which file to write to in outer loop
 
-        Dim myDir As String = System.IO.Path.GetDirectoryName( _
-         System.Reflection.Assembly.GetExecutingAssembly().Location)
         Dim pastWriter As New SerialPort
-        Dim DS As DataSet
         Dim abAddress(3) As Byte
         Dim PollAddress As String
 
-        Dim reader As XmlReader
-        reader = XmlReader.Create(myDir + "\SystemSetup.xml", New XmlReaderSettings())
-        DS = New DataSet
-        DS.ReadXml(reader)
-        reader.Close()
-        ' The timer address and port come from columns 4 and 5, not the gauge address in column
-        ' 10.
-        PollAddress = DS.Tables(0).Rows(0).Item(4)
-        pastWriter.PortName = Convert.ToString(DS.Tables(0).Rows(0).Item(5))
+        ' The timer's address and port, as Timers.xml lists them, come from the caller.
+        PollAddress = TimerID
+        pastWriter.PortName = TimerPort
 
         'Get the address
 

@@ -433,10 +433,16 @@ Partial Public Class frmSystemSetup
                 If ds2.Tables(0).Rows(G)(4) = "True" And (TodayDate Mod 2 = 1) Then ' Day Are either even or odd
                     TodayDay = True
                     ' In odd-day mode with column 5 "1", the 31st is skipped and InitializeTimer
-                    ' is called.
+                    ' is called for each of the group's timers, at its port in Timers.xml.
                     If TodayDate = 31 And ds2.Tables(0).Rows(G)(5) = "1" Then
                         TodayDay = False
-                        Call InitializeTimer()
+                        For Each SkipTimerID As String In CStr(ds2.Tables(0).Rows(G)(2)).Replace(" ", "").Split(","c)
+                            For iSkip As Integer = 0 To Timers - 1
+                                If SkipTimerID = dsTimers.Tables(0).Rows(iSkip)(0) Then
+                                    Call InitializeTimer(SkipTimerID, dsTimers.Tables(0).Rows(iSkip)(2))
+                                End If
+                            Next
+                        Next
                     End If
                 End If
                 ' Column 6 combined with column 8 (later sent as IntervalCount) being "0" makes

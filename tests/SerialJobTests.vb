@@ -98,6 +98,19 @@ Public Class SerialJobTests
     End Sub
 
     <Fact>
+    Public Sub InitializeTimerSendsTheThreeClearFramesToTheGivenTimerAtItsPort()
+        Using line As New TimerLine(0), boxes As New MessageBoxes()
+            Dim setup As New frmSystemSetup()
+            setup.InitializeTimer("0A1B2C", TimerLine.Port)
+            line.WaitFor("address 0A1B2C command 16")
+            For Each command As String In {"14", "15", "16"}
+                Assert.Contains("address 0A1B2C command " & command & " bytes ", line.Output)
+            Next
+            Assert.Empty(boxes.Seen)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ClearTimerInThisGroupSendsTheProgramsToTheGroupsTimersOnly()
         Using line As New TimerLine(0), boxes As New MessageBoxes(DialogResult.Yes)
             helper.AddTimer("0A1B2C", "Front", TimerLine.Port)
