@@ -181,7 +181,7 @@ Public Class TimerManagerHelper
         ' The collision check runs only when the ID changes, so saving a timer under its own ID is
         ' not rejected as a duplicate.
         If Not aTimerId_in.Split(",")(0).Equals(aNewTimerValue.Split(",")(0).Trim()) Then
-            timerIdExists = Not String.IsNullOrEmpty(Me.GetTimerById(aNewTimerValue.Split(",")(0)))
+            timerIdExists = Not String.IsNullOrEmpty(Me.GetTimerById(aNewTimerValue.Split(",")(0).Trim()))
             If timerIdExists Then
                 MessageBox.Show("The New Timer ID is already in use. Please choose another Timer ID and try again!", "Expand ET", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False

@@ -9,12 +9,13 @@ Public Class frmAddNewTimer
     Dim myHelper As New TimerManagerHelper
 
     ''' <summary>
-    ''' Filters by key code, not by character: top-row digits 48-57, A-F 65-70, numpad digits 96-105
-    ''' and Backspace pass. Shift is not checked, so lowercase a-f also get through.
+    ''' Filters by key code, not by character: top-row digits 48-57 without Shift, A-F 65-70, numpad
+    ''' digits 96-105 and Backspace pass. Shift is not checked for letters, so lowercase a-f also get
+    ''' through.
     ''' </summary>
     Private Sub txtTimerID_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTimerID.KeyDown
         'Only allow valid key values. 
-        If (e.KeyValue > 47 And e.KeyValue < 58) Or _
+        If (e.KeyValue > 47 And e.KeyValue < 58 And Not e.Shift) Or _
             e.KeyCode = Keys.Back Or _
             (e.KeyValue > 64 And e.KeyValue < 71) Or _
             (e.KeyValue > 95 And e.KeyValue < 106) _

@@ -85,7 +85,7 @@ Public Class frmClearAllTimers
                             Bytes(32) = 1
                             Bytes(33) = 1
 
-                            Com1.Write(Bytes, 0, 46)
+                            Com1.Write(Bytes, 0, 45)
                             Com1.Close()
                             ' The port is closed and the thread waits 2 seconds between frames, so
                             ' each timer takes about 6 seconds here; the form does not respond
@@ -128,6 +128,8 @@ Public Class frmClearAllTimers
                             Com1.Close()
                             System.Threading.Thread.Sleep(2000)
                             ProgressBar1.Value = ProgressBar1.Value + 1
+                            ' Written only when every frame for this timer was sent.
+                            Main1.WriteLogFile("Initalized Timer: " & TimerName & " Programs A/B/C cleared")
 
                         Catch Ex As Exception
                             MessageBox.Show(Ex.Message, "Serial Port write Error")
@@ -138,9 +140,6 @@ Public Class frmClearAllTimers
                         If Not Com1 Is Nothing And Com1.IsOpen Then
                             Com1.Close()
                         End If
-                        ' Written whether or not the writes succeeded; a failure shows up only in
-                        ' the earlier error log line.
-                        Main1.WriteLogFile("Initalized Timer: " & TimerName & " Programs A/B/C cleared")
                     Next
                 End If
 
@@ -175,7 +174,7 @@ Public Class frmClearAllTimers
                             Bytes(32) = 1
                             Bytes(33) = 1
 
-                            Com1.Write(Bytes, 0, 46)
+                            Com1.Write(Bytes, 0, 45)
                             Com1.Close()
                             System.Threading.Thread.Sleep(2000)
                             ProgressBar1.Value = ProgressBar1.Value + 1
@@ -236,6 +235,7 @@ Public Class frmClearAllTimers
                             Com1.Close()
                             System.Threading.Thread.Sleep(2000)
                             ProgressBar1.Value = ProgressBar1.Value + 1
+                            Main1.WriteLogFile("Initalized Timer: " & TimerName & " Programs A/B/C/D cleared")
 
                         Catch Ex As Exception
                             MessageBox.Show(Ex.Message, "Serial Port write Error")
@@ -244,7 +244,6 @@ Public Class frmClearAllTimers
                         If Not Com1 Is Nothing And Com1.IsOpen Then
                             Com1.Close()
                         End If
-                        Main1.WriteLogFile("Initalized Timer: " & TimerName & " Programs A/B/C/D cleared")
                     Next
                 End If
                 If rbD.Checked = True Then
@@ -280,10 +279,11 @@ Public Class frmClearAllTimers
                             Bytes(32) = 1                                                        'stations run times are in these bytes
                             Bytes(33) = 1
 
-                            Com1.Write(Bytes, 0, 46)
+                            Com1.Write(Bytes, 0, 45)
                             Com1.Close()
                             System.Threading.Thread.Sleep(2000)
                             ProgressBar1.Value = ProgressBar1.Value + 1
+                            Main1.WriteLogFile("Initalized Timer: " & TimerName & " Program D cleared")
 
                         Catch Ex As Exception
                             MessageBox.Show(Ex.Message, "Serial Port write Error")
@@ -292,7 +292,6 @@ Public Class frmClearAllTimers
                         If Not Com1 Is Nothing And Com1.IsOpen Then
                             Com1.Close()
                         End If
-                        Main1.WriteLogFile("Initalized Timer: " & TimerName & " Program D cleared")
                     Next
                 End If
                 ' Reached after whichever branch ran, including when no option was chosen.

@@ -67,6 +67,7 @@ Public Class frmClearThisGroup
             'Read the xml file
             datasetTimer = New DataSet
             datasetTimer.ReadXml(sReaderTimer)
+            sReaderTimer.Close()
             recordsCountTimer = datasetTimer.Tables(0).Rows.Count
             Dim i_GroupListItems As Integer = 0
 
@@ -98,14 +99,16 @@ Public Class frmClearThisGroup
                 ProgressBar1.Value = 0
                 For i = 0 To i_GroupListItems - 1
                     strTimerId = arrGroupListItems(i).ToString
-                    sp.PortName = arrTimerComPorts(i).ToString
-                    ' The first six characters of the id are read as three hex pairs, so "1A2B3C"
-                    ' gives the address bytes 26, 43 and 60.
-                    bytearrayint(0) = Convert.ToInt32(strTimerId.Substring(0, 2), 16)
-                    bytearrayint(1) = Convert.ToInt32(strTimerId.Substring(2, 2), 16)
-                    bytearrayint(2) = Convert.ToInt32(strTimerId.Substring(4, 2), 16)
-
                     Try
+                        ' A timer with no row in Timers.xml has no port; the Catch reports it and
+                        ' the loop goes on to the next timer.
+                        sp.PortName = arrTimerComPorts(i).ToString
+                        ' The first six characters of the id are read as three hex pairs, so "1A2B3C"
+                        ' gives the address bytes 26, 43 and 60.
+                        bytearrayint(0) = Convert.ToInt32(strTimerId.Substring(0, 2), 16)
+                        bytearrayint(1) = Convert.ToInt32(strTimerId.Substring(2, 2), 16)
+                        bytearrayint(2) = Convert.ToInt32(strTimerId.Substring(4, 2), 16)
+
                         ' The port is opened for each command and closed after it; the line
                         ' settings are 2400 baud, no parity, one stop bit.
                         sp.Open()
@@ -130,7 +133,7 @@ Public Class frmClearThisGroup
                         Next
                         sendarray(32) = 1
                         sendarray(33) = 1
-                        sp.Write(sendarray, 0, 46)
+                        sp.Write(sendarray, 0, 45)
                         sp.Close()
                         ' Each command is followed by a 2 second pause, so A/B/C takes about 6
                         ' seconds per timer and the form is busy for the whole run.
@@ -170,6 +173,8 @@ Public Class frmClearThisGroup
                         sp.Close()
                         System.Threading.Thread.Sleep(2000)
                         ProgressBar1.Value = ProgressBar1.Value + 1
+                        ' Written only when every frame for this timer was sent.
+                        Main1.WriteLogFile("Initalized Timer: " & strTimerId & " Programs A/B/C cleared")
 
                     Catch ex As Exception
                         ' A failure stops the remaining commands for this timer only; the loop
@@ -180,9 +185,6 @@ Public Class frmClearThisGroup
                     ' The port must be closed before the next timer, since the same SerialPort
                     ' object gets a new PortName and that cannot be set while it is open.
                     If sp IsNot Nothing And sp.IsOpen Then sp.Close()
-                    ' This line is written for every timer, whether or not the writes above
-                    ' succeeded.
-                    Main1.WriteLogFile("Initalized Timer: " & strTimerId & " Programs A/B/C cleared")
                 Next
             End If
 
@@ -193,12 +195,12 @@ Public Class frmClearThisGroup
                 ProgressBar1.Value = 0
                 For i = 0 To i_GroupListItems - 1
                     strTimerId = arrGroupListItems(i).ToString
-                    sp.PortName = arrTimerComPorts(i).ToString
-                    bytearrayint(0) = Convert.ToInt32(strTimerId.Substring(0, 2), 16)
-                    bytearrayint(1) = Convert.ToInt32(strTimerId.Substring(2, 2), 16)
-                    bytearrayint(2) = Convert.ToInt32(strTimerId.Substring(4, 2), 16)
-
                     Try
+                        sp.PortName = arrTimerComPorts(i).ToString
+                        bytearrayint(0) = Convert.ToInt32(strTimerId.Substring(0, 2), 16)
+                        bytearrayint(1) = Convert.ToInt32(strTimerId.Substring(2, 2), 16)
+                        bytearrayint(2) = Convert.ToInt32(strTimerId.Substring(4, 2), 16)
+
                         sp.Open()
                         sp.DiscardInBuffer()
                         sp.DiscardOutBuffer()
@@ -218,7 +220,7 @@ Public Class frmClearThisGroup
                         Next
                         sendarray(32) = 1
                         sendarray(33) = 1
-                        sp.Write(sendarray, 0, 46)
+                        sp.Write(sendarray, 0, 45)
                         sp.Close()
                         System.Threading.Thread.Sleep(2000)
                         ProgressBar1.Value = ProgressBar1.Value + 1
@@ -270,13 +272,13 @@ Public Class frmClearThisGroup
                         sp.Close()
                         System.Threading.Thread.Sleep(2000)
                         ProgressBar1.Value = ProgressBar1.Value + 1
+                        Main1.WriteLogFile("Initalized Timer: " & strTimerId & " Programs A/B/C/D cleared")
 
                     Catch ex As Exception
                         MessageBox.Show(ex.Message, "Serial Port write Error")
                         Main1.WriteLogFile("Serial Port write Error when - initialize timer - " & ex.Message)
                     End Try
                     If sp IsNot Nothing And sp.IsOpen Then sp.Close()
-                    Main1.WriteLogFile("Initalized Timer: " & strTimerId & " Programs A/B/C/D cleared")
                 Next
             End If
 
@@ -285,12 +287,12 @@ Public Class frmClearThisGroup
                 ProgressBar1.Value = 0
                 For i = 0 To i_GroupListItems - 1
                     strTimerId = arrGroupListItems(i).ToString
-                    sp.PortName = arrTimerComPorts(i).ToString
-                    bytearrayint(0) = Convert.ToInt32(strTimerId.Substring(0, 2), 16)
-                    bytearrayint(1) = Convert.ToInt32(strTimerId.Substring(2, 2), 16)
-                    bytearrayint(2) = Convert.ToInt32(strTimerId.Substring(4, 2), 16)
-
                     Try
+                        sp.PortName = arrTimerComPorts(i).ToString
+                        bytearrayint(0) = Convert.ToInt32(strTimerId.Substring(0, 2), 16)
+                        bytearrayint(1) = Convert.ToInt32(strTimerId.Substring(2, 2), 16)
+                        bytearrayint(2) = Convert.ToInt32(strTimerId.Substring(4, 2), 16)
+
                         sp.Open()
                         sp.DiscardInBuffer()
                         sp.DiscardOutBuffer()
@@ -310,22 +312,20 @@ Public Class frmClearThisGroup
                         Next
                         sendarray(32) = 1
                         sendarray(33) = 1
-                        sp.Write(sendarray, 0, 46)
+                        sp.Write(sendarray, 0, 45)
                         sp.Close()
                         System.Threading.Thread.Sleep(2000)
                         ProgressBar1.Value = ProgressBar1.Value + 1
+                        Main1.WriteLogFile("Initalized Timer: " & strTimerId & " Program D cleared")
 
                     Catch ex As Exception
                         MessageBox.Show(ex.Message, "Serial Port write Error")
                         Main1.WriteLogFile("Serial Port write Error when - initialize timer - " & ex.Message)
                     End Try
                     If sp IsNot Nothing And sp.IsOpen Then sp.Close()
-                    Main1.WriteLogFile("Initalized Timer: " & strTimerId & " Program D cleared")
                 Next
             End If
 
-            ' The reader stays open until every timer has been handled.
-            sReaderTimer.Close()
         Else
             MsgBox("There are no timers in the system yet. You need to have at least one to edit.")
         End If

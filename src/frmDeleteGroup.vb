@@ -22,7 +22,7 @@ Public Class frmDeleteGroup
         If String.IsNullOrEmpty(cmbListOfGroups.Text) Then
             MessageBox.Show("No Group To Delete.", "Expand ET", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
-            If myHelper.DeleteGroupByName(cmbListOfGroups.SelectedItem.ToString()) Then
+            If myHelper.DeleteGroupByName(cmbListOfGroups.Text) Then
                 MessageBox.Show("The selected Group is selected successfully.", "Expand ET", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' Running Load again refills the list, so the deleted group drops out and the
                 ' first remaining one is shown.

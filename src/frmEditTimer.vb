@@ -38,7 +38,7 @@ Public Class frmEditTimer
             Exit Sub
         End If
         ' The old entry is the key; the new record keeps the ID, name, port order read back above.
-        If Me.myHelper.UpdateTimerById(cmbListOfTimers.SelectedItem.ToString, Me.txtTimerId.Text + ", " + txtTimerName.Text + ", " + cmbPortNames.Text) Then
+        If Me.myHelper.UpdateTimerById(cmbListOfTimers.Text, Me.txtTimerId.Text + ", " + txtTimerName.Text + ", " + cmbPortNames.Text) Then
             MessageBox.Show("Timer is updated with New Timer Information!", "Expand ET", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.txtTimerId.Text = ""
             Me.txtTimerName.Text = ""

@@ -17,32 +17,32 @@ Public Class frmPlantSpecies
         If File.Exists(myPath & "\ks.xml") Then
 
             ' Set a variable to the ks.xml file path.
-            Dim ksFile As XmlReader = XmlReader.Create(myPath & "\ks.xml", New XmlReaderSettings())
-            ' Create a new DataSet.
-            Dim ksSet As New DataSet()
+            Using ksFile As XmlReader = XmlReader.Create(myPath & "\ks.xml", New XmlReaderSettings())
+                ' Create a new DataSet.
+                Dim ksSet As New DataSet()
 
-            ' Read the file into the DataSet.
-            ksSet.ReadXml(ksFile)
+                ' Read the file into the DataSet.
+                ksSet.ReadXml(ksFile)
 
-            ' Set Datagrid view source
-            DataGridView1.DataSource = ksSet
+                ' Set Datagrid view source
+                DataGridView1.DataSource = ksSet
 
-            ' Set the DataGridView DataSource to the ks.xml DataTable.
-            DataGridView1.DataSource = ksSet.Tables(0)
+                ' Set the DataGridView DataSource to the ks.xml DataTable.
+                DataGridView1.DataSource = ksSet.Tables(0)
 
-            'Resize datagridview columns
-            DataGridView1.Columns(0).Width = 170
+                'Resize datagridview columns
+                DataGridView1.Columns(0).Width = 170
 
-            ' Assumes ks.xml yields at least 13 columns, the name plus twelve months; fewer makes
-            ' this index throw.
-            For index As Integer = 1 To 12
-                DataGridView1.Columns(index).Width = 45
-            Next index
-            ' read only cells
-            DataGridView1.Columns(0).ReadOnly = True
+                ' Assumes ks.xml yields at least 13 columns, the name plus twelve months; fewer makes
+                ' this index throw.
+                For index As Integer = 1 To 12
+                    DataGridView1.Columns(index).Width = 45
+                Next index
+                ' read only cells
+                DataGridView1.Columns(0).ReadOnly = True
 
             ' Clean up the XmlReader.
-            ksFile.Close()
+            End Using
         Else
 
             MsgBox("No file found")
@@ -108,8 +108,8 @@ Public Class frmPlantSpecies
     Private Sub btnAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddNew.Click
         Dim myPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
 
-        ' Reloads ks.xml from disk, so grid edits not yet saved are lost when the grid is rebound
-        ' below.
+        ' Starts from a copy of the grid's rows, so edits not yet saved are kept when the grid is
+        ' rebound below.
         If File.Exists(myPath & "\ks.xml") Then
 
             ' Set a variable to the ks.xml file path.
@@ -118,11 +118,15 @@ Public Class frmPlantSpecies
             Dim ksSet As New DataSet()  ' Create a new DataSet.
             Dim myDataTable As New DataTable()
 
-            ksSet.ReadXml(ksFile)       ' Read the file into the DataSet.
+            ksSet = CType(DataGridView1.DataSource, DataTable).DataSet.Copy()
             myDataTable = ksSet.Tables(0)
             ksFile.Close()
 
             Dim myStr As String = Me.tbPlantSpieces.Text()
+            If myStr.Trim() = "" Then
+                MsgBox("Please type a name for the new Plant Species.")
+                Return
+            End If
             Dim growerCount As Integer = ksSet.Tables(0).Rows.Count
             For index As Integer = 0 To growerCount - 1
                 ' Exact match against column 0 of each row.

@@ -102,6 +102,7 @@ Partial Public Class frmSystemSetup
                     For i As Integer = 0 To rows - 1
                         Dim curSource As Integer
                         curSource = SelectedGroupsDataset.Tables(0).Rows(i)(8)
+                        newSource = curSource
                         ' Column 8 steps back once per elapsed day and wraps to column 7 minus 1
                         ' below zero. For example, column 7 = 3 and column 8 = 1 over 4 days goes
                         ' 0, 2, 1, 0, so 0 is stored.
@@ -211,7 +212,7 @@ Partial Public Class frmSystemSetup
 
                 .WriteElementString("EnableRainGauage", CheckBox_EnabledRainGauge.CheckState)
 
-                If cbRainGauge.SelectedText = "" Then
+                If cbRainGauge.SelectedItem = "" Then
                     .WriteElementString("RainGaugeTimer", "")
                 Else
                     .WriteElementString("RainGaugeTimer", cbRainGauge.SelectedItem.ToString)
@@ -273,6 +274,8 @@ Partial Public Class frmSystemSetup
             xmlFileReader_Timer.Close()
         Else
             MsgBox("There is no Timer in the system yet.")
+            SystemSetupxmlFileReader.Close()
+            Exit Sub
         End If
 
         Try
@@ -300,8 +303,9 @@ Partial Public Class frmSystemSetup
             SystemSetupxmlFileReader.Close()
         Catch ex As Exception
             SystemSetupxmlFileReader.Close()
+            If sp1.IsOpen Then sp1.Close()
             MessageBox.Show(ex.Message, "Serial Port write Error")
-
+            Exit Sub
         End Try
         SystemSetupxmlFileReader.Close()
         Dim MSG As String
@@ -327,6 +331,7 @@ Partial Public Class frmSystemSetup
 
         If stimer = "" Then
             MsgBox("No timer has been selected and saved for the tipping bucket rain gauge")
+            frmReadRainGauge.Close()
             Exit Sub
         End If
 
@@ -344,6 +349,8 @@ Partial Public Class frmSystemSetup
             xmlFileReader_Timer.Close()
         Else
             MsgBox("There is no Timer in the system yet.")
+            frmReadRainGauge.Close()
+            Exit Sub
         End If
 
         Try

@@ -369,6 +369,7 @@ Partial Public Class frmSystemSetup
             reader.Close()
         Catch ex As Exception
             reader.Close()
+            If pastWriter.IsOpen Then pastWriter.Close()
             MessageBox.Show(ex.Message, "Serial Port write Error")
 
         End Try
@@ -402,9 +403,9 @@ Partial Public Class frmSystemSetup
             abAddress(1) = Convert.ToInt32(PollAddress.Substring(2, 2), 16)
             abAddress(2) = Convert.ToInt32(PollAddress.Substring(4, 2), 16)
         Catch ex As Exception
-            ' If parsing fails, the address bytes keep their default values and the writes below
-            ' still go ahead.
+            ' If parsing fails, nothing is sent: the frames would carry no timer's address.
             Main1.WriteLogFile(" ERROR: " + ex.Message)
+            Exit Sub
         End Try
 
         ' first get the correct address of the timer from database
@@ -423,7 +424,8 @@ Partial Public Class frmSystemSetup
             pastWriter.BaudRate = 2400
             pastWriter.Parity = Parity.None
             pastWriter.StopBits = StopBits.One
-            ' Indexes 0 to 45 give a 46-byte frame. Index 45 is never assigned, so it stays 0.
+            ' Each pump frame is indexes 0 to 44, 45 bytes, as UpDateTimer sends; index 45 is never
+            ' assigned or sent.
             Dim writeBuffer As Byte() = New Byte(45) {}
 
             'First Pump
@@ -444,7 +446,7 @@ Partial Public Class frmSystemSetup
             writeBuffer(32) = 1
             writeBuffer(33) = 1
 
-            pastWriter.Write(writeBuffer, 0, 46)
+            pastWriter.Write(writeBuffer, 0, 45)
             pastWriter.Close()
             ' The port is closed and there is a two-second pause between frames, so each frame is
             ' sent on its own.

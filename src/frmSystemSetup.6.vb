@@ -78,13 +78,16 @@ Partial Public Class frmSystemSetup
 
             proc.Start()
             ' Blocks until the weather program exits, so data.txt is read only after it has
-            ' finished writing. If the start fails, the error is logged and data.txt is read
-            ' anyway.
+            ' finished writing. If the start fails, the error is logged and the run stops, so an
+            ' old data.txt is not taken for a new day.
             proc.WaitForExit()     'When a weather application is being processed will need to wait until it has completed its task
             'before retrieving weather data
             proc.Close()
         Catch ex As Exception
             Main1.WriteLogFile(" ERROR: " + ex.Message())
+            Reader.Close()
+            MessageForm.Close()
+            Return
         End Try
 
         Main1.WriteLogFile("Got weather data from weather application")
@@ -152,6 +155,7 @@ Partial Public Class frmSystemSetup
             'Create  DataSets.
             Dim dsTS As New DataSet
             dsTS.ReadXml(readerTS)
+            readerTS.Close()
             ' Opening MB.csv here throws, and aborts the whole routine, if the timer has no MB.csv
             ' yet.
             Dim Reader2 As New IO.StreamReader(Path & "\" & BTimerInfo & "MB.csv")
@@ -418,6 +422,7 @@ Partial Public Class frmSystemSetup
         Dim GroupName As String
         ' With no groups, only the balances are updated.
         If crec = 0 Then
+            readerGroups.Close()
             Return
         End If
         For G As Integer = 0 To crec - 1
@@ -506,7 +511,7 @@ Partial Public Class frmSystemSetup
                             End If
                         Next
                     Next
-                    readerTimers.Close()
+                    readerTimers3.Close()
                     MessageForm2.Show()
 
                     'after processing weather data, develop irrigation schedules by the timer for each day
@@ -549,6 +554,7 @@ Partial Public Class frmSystemSetup
                         Dim readerTS As XmlReader = XmlReader.Create(Path + "\" + BTimerInfo + "TS.xml", New XmlReaderSettings())
                         Dim dsTS As New DataSet
                         dsTS.ReadXml(readerTS)
+                        readerTS.Close()
                         Dim SoilTypeArray As Integer
 
                         For iStation As Integer = 1 To 8
@@ -645,8 +651,12 @@ Partial Public Class frmSystemSetup
                         Dim SoakTime(8) As Decimal
                         For iStation As Integer = 0 To 7
                             ' Example: 0.3 / 0.9625 * 60 = 18.7 minutes of soak between cycles of
-                            ' the same station.
-                            SoakTime(iStation) = ThetaWP(iStation + 1) / PrecipitationRate(iStation + 1) * 60
+                            ' the same station. A station with no flow has no rate and no soak.
+                            If PrecipitationRate(iStation + 1) = 0 Then
+                                SoakTime(iStation) = 0
+                            Else
+                                SoakTime(iStation) = ThetaWP(iStation + 1) / PrecipitationRate(iStation + 1) * 60
+                            End If
                         Next
 
                         For iStation As Integer = 0 To 7

@@ -11,7 +11,7 @@ Public Class DailyRunTests
 
     ''' <summary>
     ''' Sets up what the user sets up through the windows: timer 0A1B2C on the stand-in's port with
-    ''' station 1 under ET control on loam, group Lawn with it due every weekday, yesterday's weather
+    ''' station 1 under ET control on loam (station 8, unused, has no flow), group Lawn with it due every weekday, yesterday's weather
     ''' at the weather stand-in, and System Setup saved with the schedule on (the rain gauge on
     ''' timer 0A1B2C: 0.2 a tip, threshold 5, 80 percent).
     ''' </summary>
@@ -25,7 +25,7 @@ Public Class DailyRunTests
         add.Close()
         Dim stations As New Xml.XmlDocument()
         stations.Load(ProgramFolder.FilePath("0A1B2CTS.xml"))
-        For Each setting As String In {"ET1=1", "SoilType1=Loam", "Slope1=0to3", "Ks1=Cool Season Grass", "Kd1=Average", "Kmc1=Average"}
+        For Each setting As String In {"ET1=1", "SoilType1=Loam", "Slope1=0to3", "Ks1=Cool Season Grass", "Kd1=Average", "Kmc1=Average", "Flow8=0"}
             stations.SelectSingleNode("//" & setting.Split("="c)(0)).InnerText = setting.Split("="c)(1)
         Next
         stations.Save(ProgramFolder.FilePath("0A1B2CTS.xml"))

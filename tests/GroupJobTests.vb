@@ -77,6 +77,11 @@ Public Class GroupJobTests
             ProgramFolder.AddLawn(helper, "0A1B2C")
             Dim form As New frmDeleteGroup()
             form.Show()
+            ' A name typed into the list that no group has deletes nothing.
+            form.cmbListOfGroups.Text = "Roses"
+            ProgramFolder.ClickOn(form.btnDeleteGroup)
+            Assert.Equal({"Lawn"}, New TimerManagerHelper().GetAvailableGroups())
+            form.cmbListOfGroups.Text = "Lawn"
             ProgramFolder.ClickOn(form.btnDeleteGroup)
             form.Close()
         End Using

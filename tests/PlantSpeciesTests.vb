@@ -17,6 +17,9 @@ Public Class PlantSpeciesTests
                 Assert.Equal({"No Two Decimal places", "Value out of range (0.00 to 9.99)", "Give decimal value"},
                              boxes.Seen.Select(Function(s) s.Substring(s.IndexOf(": ") + 2)).ToArray())
 
+                ' An edit not yet saved, ended by moving to the next row, stays through adding a species.
+                form.DataGridView1.Rows(0).Cells(1).Value = "0.75"
+                form.DataGridView1.CurrentCell = form.DataGridView1.Rows(1).Cells(1)
                 form.tbPlantSpieces.Text = "Cool Season Grass"
                 ProgramFolder.ClickOn(form.Controls.Find("btnAddNew", True)(0))
                 form.tbPlantSpieces.Text = "Shrubs"
@@ -30,7 +33,7 @@ Public Class PlantSpeciesTests
             Dim saved As New DataSet()
             saved.ReadXml(ksFile)
             Assert.Equal({"Cool Season Grass", "Warm Season Grass", "Shrubs"}, saved.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
-            Assert.Equal("0.5", CStr(saved.Tables(0).Rows(2)(12)))
+            Assert.Equal({"0.75", "0.5"}, {CStr(saved.Tables(0).Rows(0)(1)), CStr(saved.Tables(0).Rows(2)(12))})
         Finally
             File.WriteAllText(ksFile, shipped)
         End Try

@@ -60,6 +60,13 @@ Public Class SerialJobTests
             line.WaitFor("rain gauge reset")
             Assert.Contains("address 0A1B2C command 90 bytes 5: 0A 1B 2C 90 00", line.Output)
             Assert.Contains("Reset rain gauge instruction was sent to timer: 0A1B2C", boxes.All)
+
+            ' A port that does not open is reported, not taken for a reset sent.
+            helper.UpdateTimerById("0A1B2C", "0A1B2C, Front, /tmp/ets-no-such-port")
+            boxes.Seen.Clear()
+            ProgramFolder.ClickOn(setup.Button_ResetRainGauge)
+            Assert.Single(boxes.Seen)
+            Assert.StartsWith("Serial Port write Error: ", boxes.Seen(0))
         End Using
     End Sub
 
@@ -90,7 +97,7 @@ Public Class SerialJobTests
             line.WaitFor("address 0D0E0F command 16")
             For Each id As String In {"0A1B2C", "0D0E0F"}
                 For Each command As String In {"14", "15", "16"}
-                    Assert.Contains("address " & id & " command " & command & " bytes ", line.Output)
+                    Assert.Contains("address " & id & " command " & command & " bytes 45:", line.Output)
                 Next
             Next
             Assert.DoesNotContain("command 17", line.Output)
@@ -101,11 +108,14 @@ Public Class SerialJobTests
     Public Sub InitializeTimerSendsTheThreeClearFramesToTheGivenTimerAtItsPort()
         Using line As New TimerLine(0), boxes As New MessageBoxes()
             Dim setup As New frmSystemSetup()
+            ' An ID that is not six hex digits gives no address: nothing is sent for it.
+            setup.InitializeTimer("0A1B", TimerLine.Port)
             setup.InitializeTimer("0A1B2C", TimerLine.Port)
             line.WaitFor("address 0A1B2C command 16")
             For Each command As String In {"14", "15", "16"}
-                Assert.Contains("address 0A1B2C command " & command & " bytes ", line.Output)
+                Assert.Contains("address 0A1B2C command " & command & " bytes 45:", line.Output)
             Next
+            Assert.Equal(3, Text.RegularExpressions.Regex.Matches(line.Output, "address ").Count)
             Assert.Empty(boxes.Seen)
         End Using
     End Sub
@@ -115,7 +125,8 @@ Public Class SerialJobTests
         Using line As New TimerLine(0), boxes As New MessageBoxes(DialogResult.Yes)
             helper.AddTimer("0A1B2C", "Front", TimerLine.Port)
             helper.AddTimer("0D0E0F", "Back", TimerLine.Port)
-            ProgramFolder.AddLawn(helper, "0A1B2C")
+            ' 0F0F0F is in no row of Timers.xml: its failure is shown and the next timer is cleared.
+            ProgramFolder.AddLawn(helper, "0F0F0F, 0A1B2C")
             ' frmClearThisGroup clears the group picked in the Edit Existing Group window.
             Dim pick As frmEditGroup = WindowsApplication1.My.MyProject.Forms.frmEditGroup
             pick.Show()
@@ -126,9 +137,11 @@ Public Class SerialJobTests
             form.Close()
             pick.Close()
             line.WaitFor("address 0A1B2C command 16")
-            Assert.Contains("address 0A1B2C command 14 bytes ", line.Output)
-            Assert.Contains("address 0A1B2C command 15 bytes ", line.Output)
+            For Each command As String In {"14", "15", "16"}
+                Assert.Contains("address 0A1B2C command " & command & " bytes 45:", line.Output)
+            Next
             Assert.DoesNotContain("0D0E0F", line.Output)
+            Assert.Contains("Serial Port write Error: ", boxes.All)
         End Using
     End Sub
 End Class

@@ -37,10 +37,24 @@ Public Class TimerJobTests
             form.txtTimerName.Text = "Back"
             form.cmbPortNames.Text = "ttyETS2"
             ProgramFolder.ClickOn(form.btnSave)
-            form.Close()
             Assert.Contains("Timer is updated with New Timer Information!", boxes.All)
+
+            ' A second timer may not take that ID, typed with a space before it; nor does a timer
+            ' typed into the list that it does not hold get saved.
+            Call New TimerManagerHelper().AddTimer("0D0E0F", "Side", "ttyETS")
+            form.Close()
+            form = New frmEditTimer()
+            form.Show()
+            form.cmbListOfTimers.SelectedIndex = 1
+            form.txtTimerId.Text = " 0A1B2C"
+            ProgramFolder.ClickOn(form.btnSave)
+            form.cmbListOfTimers.Text = "0F0F0F, Nobody"
+            ProgramFolder.ClickOn(form.btnSave)
+            form.Close()
+            Assert.Contains("The New Timer ID is already in use.", boxes.All)
         End Using
         Assert.Equal("0A1B2C, Back, ttyETS2, ", New TimerManagerHelper().GetTimerById("0A1B2C"))
+        Assert.Equal({"0A1B2C, Back", "0D0E0F, Side"}, New TimerManagerHelper().GetAvailableTimers())
     End Sub
 
     <Fact>

@@ -3,7 +3,7 @@
 ' each one: address (three bytes), command and all bytes. It keeps a tipping bucket's count of tips,
 ' given when it starts; it answers a rain gauge poll (&H80) with the count in two bytes, high then
 ' low, and sets the count to 0 on a reset (&H90). Frames: 5 bytes for &H80 and &H90, 13 for the
-' clock &H20, 45 for the programs &H14 to &H17 (some are sent with one extra zero byte).
+' clock &H20, 45 for the programs &H14 to &H17 (a trailing zero sent after one is read into it).
 '   TimerDevice.exe <port> [tips]
 Imports System.IO.Ports
 
