@@ -11,9 +11,9 @@ Public Class DailyRunTests
 
     ''' <summary>
     ''' Sets up what the user sets up through the windows: timer 0A1B2C on the stand-in's port with
-    ''' station 1 under ET control on loam (station 8, unused, has no flow), group Lawn with it due every weekday, yesterday's weather
-    ''' at the weather stand-in, and System Setup saved with the schedule on (the rain gauge on
-    ''' timer 0A1B2C: 0.2 a tip, threshold 5, 80 percent).
+    ''' station 1 under ET control on loam (station 8, unused, has no flow), group Lawn with it due
+    ''' every weekday, yesterday's weather at the weather stand-in, and System Setup saved with the
+    ''' schedule on (the rain gauge on timer 0A1B2C: 0.2 a tip, threshold 5, 80 percent).
     ''' </summary>
     Private Sub ReadySetup(ByVal boxes As MessageBoxes, ByVal rainGauge As Boolean)
         Dim add As New frmAddNewTimer()
