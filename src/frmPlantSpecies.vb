@@ -112,15 +112,10 @@ Public Class frmPlantSpecies
         ' rebound below.
         If File.Exists(myPath & "\ks.xml") Then
 
-            ' Set a variable to the ks.xml file path.
-            Dim ksFile As XmlReader = XmlReader.Create(myPath & "\ks.xml", New XmlReaderSettings())
-
-            Dim ksSet As New DataSet()  ' Create a new DataSet.
+            Dim ksSet As DataSet = CType(DataGridView1.DataSource, DataTable).DataSet.Copy()
             Dim myDataTable As New DataTable()
 
-            ksSet = CType(DataGridView1.DataSource, DataTable).DataSet.Copy()
             myDataTable = ksSet.Tables(0)
-            ksFile.Close()
 
             Dim myStr As String = Me.tbPlantSpieces.Text()
             If myStr.Trim() = "" Then
