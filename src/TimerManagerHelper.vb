@@ -32,7 +32,7 @@ Public Class TimerManagerHelper
         Dim timerNodeValue As XmlNode
         Dim TimerListNode As XmlNode
 
-        TimerListNode = CType(TimersDocument.GetElementsByTagName("TimersList"), XmlNodeList)(0)
+        TimerListNode = TimersDocument.GetElementsByTagName("TimersList")(0)
 
         ' At most MaxTimers timers are kept. The count is checked before the duplicate check, so a
         ' full list reports the limit even for an existing ID.
@@ -93,7 +93,7 @@ Public Class TimerManagerHelper
 
         PrepareTimersXMLFile()
 
-        Dim timersListNode = CType(TimersDocument.GetElementsByTagName("TimersList"), XmlNodeList)(0)
+        Dim timersListNode = TimersDocument.GetElementsByTagName("TimersList")(0)
 
         If Not (timersListNode Is Nothing) AndAlso timersListNode.ChildNodes.Count > 0 Then
 
@@ -102,13 +102,13 @@ Public Class TimerManagerHelper
             For Each currentTimerNode In timersListNode.ChildNodes
                 Dim item As String = ""
                 If currentTimerNode.ChildNodes.Item(0).ChildNodes.Count > 0 Then
-                    item = item + currentTimerNode.ChildNodes(0).ChildNodes.Item(0).Value.ToString() + ", "
+                    item = item + currentTimerNode.ChildNodes(0).ChildNodes.Item(0).Value + ", "
                 Else
                     item = item + ", "
                 End If
 
                 If (currentTimerNode.ChildNodes(1).ChildNodes.Count > 0) Then
-                    item = item + currentTimerNode.ChildNodes(1).ChildNodes.Item(0).Value.ToString()
+                    item = item + currentTimerNode.ChildNodes(1).ChildNodes.Item(0).Value
                 End If
 
 
@@ -130,7 +130,7 @@ Public Class TimerManagerHelper
 
         PrepareTimersXMLFile()
 
-        Dim timersList = CType(TimersDocument.GetElementsByTagName("Timer"), XmlNodeList)
+        Dim timersList = TimersDocument.GetElementsByTagName("Timer")
 
         Dim currentTimer As XmlNode
         For Each currentTimer In timersList
@@ -176,7 +176,7 @@ Public Class TimerManagerHelper
         Dim timerIdExists As Boolean = False
         PrepareTimersXMLFile()
 
-        Dim timersList = CType(TimersDocument.GetElementsByTagName("Timer"), XmlNodeList)
+        Dim timersList = TimersDocument.GetElementsByTagName("Timer")
 
         ' The collision check runs only when the ID changes, so saving a timer under its own ID is
         ' not rejected as a duplicate.
@@ -237,7 +237,7 @@ Public Class TimerManagerHelper
         Dim isTimerDeleted As Boolean = False
         PrepareTimersXMLFile()
 
-        Dim timersList = CType(TimersDocument.GetElementsByTagName("Timer"), XmlNodeList)
+        Dim timersList = TimersDocument.GetElementsByTagName("Timer")
 
         ' A timer listed in any group cannot be deleted. The group lookup trims both IDs before
         ' comparing them.
@@ -305,7 +305,7 @@ Public Class TimerManagerHelper
 
         PrepareGroupsXMLFile()
 
-        Dim groupListNode = CType(GroupsDocument.GetElementsByTagName("GroupsList"), XmlNodeList)(0)
+        Dim groupListNode = GroupsDocument.GetElementsByTagName("GroupsList")(0)
         If Not (groupListNode Is Nothing) AndAlso groupListNode.ChildNodes.Count >= MaxGroups Then
             MessageBox.Show("You are exceeding maximum number of groups. Try to delete existing groups and try again!", "Expand ET", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
@@ -495,7 +495,7 @@ Public Class TimerManagerHelper
 
         PrepareGroupsXMLFile()
 
-        Dim groupsList = CType(GroupsDocument.GetElementsByTagName("Group"), XmlNodeList)
+        Dim groupsList = GroupsDocument.GetElementsByTagName("Group")
 
         Dim currentGroup As XmlNode
         For Each currentGroup In groupsList
@@ -514,13 +514,13 @@ Public Class TimerManagerHelper
 
         PrepareGroupsXMLFile()
 
-        Dim groupsListNode = CType(GroupsDocument.GetElementsByTagName("GroupsList"), XmlNodeList)(0)
+        Dim groupsListNode = GroupsDocument.GetElementsByTagName("GroupsList")(0)
 
         If Not (groupsListNode Is Nothing) AndAlso groupsListNode.ChildNodes.Count > 0 Then
 
             Dim currentGroupNode As XmlNode
             For Each currentGroupNode In groupsListNode.ChildNodes
-                Dim item As String = currentGroupNode.ChildNodes(0).ChildNodes.Item(0).Value.ToString()
+                Dim item As String = currentGroupNode.ChildNodes(0).ChildNodes.Item(0).Value
                 groups.Add(item)
             Next
         End If
@@ -539,7 +539,7 @@ Public Class TimerManagerHelper
 
         PrepareGroupsXMLFile()
 
-        Dim groupsList = CType(GroupsDocument.GetElementsByTagName("Group"), XmlNodeList)
+        Dim groupsList = GroupsDocument.GetElementsByTagName("Group")
 
         Dim currentGroup As XmlNode
         For Each currentGroup In groupsList
@@ -565,22 +565,22 @@ Public Class TimerManagerHelper
         Dim flagUpdateOperation As Boolean = False
         PrepareGroupsXMLFile()
 
-        Dim groupsList = CType(GroupsDocument.GetElementsByTagName("Group"), XmlNodeList)
+        Dim groupsList = GroupsDocument.GetElementsByTagName("Group")
 
         Dim currentGroup As XmlNode
         For Each currentGroup In groupsList
 
             If currentGroup.ChildNodes.Item(0).ChildNodes.Item(0).Value.Equals(aGroupName_in) Then
-                currentGroup.ChildNodes.Item(0).ChildNodes.Item(0).Value = aGroupObject_in.GroupName.ToString()             ' Updating group name
+                currentGroup.ChildNodes.Item(0).ChildNodes.Item(0).Value = aGroupObject_in.GroupName             ' Updating group name
                 currentGroup.ChildNodes.Item(1).ChildNodes.Item(0).Value = aGroupObject_in.EnableGroup.ToString()           ' Updating enable group
                 ' After a reload, an empty TimerIDs element has no text node, so one is created
                 ' here instead of being set. The other fields are set directly and must already
                 ' hold text.
                 If (currentGroup.ChildNodes(2).ChildNodes.Count > 0) Then           ' Updating the timer IDs that are attached to this group
-                    currentGroup.ChildNodes.Item(2).ChildNodes.Item(0).Value = aGroupObject_in.TimerIDs.ToString()
+                    currentGroup.ChildNodes.Item(2).ChildNodes.Item(0).Value = aGroupObject_in.TimerIDs
                 Else
                     Dim timerNodeValue As XmlNode = GroupsDocument.CreateNode(XmlNodeType.Text, "TimerIdsValue", "")
-                    timerNodeValue.Value = aGroupObject_in.TimerIDs.ToString()
+                    timerNodeValue.Value = aGroupObject_in.TimerIDs
                     currentGroup.ChildNodes.Item(2).AppendChild(timerNodeValue)
                 End If
                 currentGroup.ChildNodes.Item(3).ChildNodes.Item(0).Value = aGroupObject_in.EvenDays.ToString()              ' Updating Even Days
@@ -621,7 +621,7 @@ Public Class TimerManagerHelper
         Dim isGroupDeleted As Boolean = False
         PrepareGroupsXMLFile()
 
-        Dim groupsList = CType(GroupsDocument.GetElementsByTagName("Group"), XmlNodeList)
+        Dim groupsList = GroupsDocument.GetElementsByTagName("Group")
 
         Dim currentGroup As XmlNode
         For Each currentGroup In groupsList
@@ -652,20 +652,20 @@ Public Class TimerManagerHelper
 
         PrepareGroupsXMLFile()
 
-        Dim groupsList = CType(GroupsDocument.GetElementsByTagName("Group"), XmlNodeList)
+        Dim groupsList = GroupsDocument.GetElementsByTagName("Group")
 
         Dim currentGroup As XmlNode
         For Each currentGroup In groupsList
 
             If currentGroup.ChildNodes.Item(2).ChildNodes.Count > 0 Then
-                Dim timerIdList As String = currentGroup.ChildNodes.Item(2).ChildNodes.Item(0).Value.ToString()
+                Dim timerIdList As String = currentGroup.ChildNodes.Item(2).ChildNodes.Item(0).Value
 
                 For Each nextTimerID As String In timerIdList.Split(",")
                     nextTimerID = nextTimerID.Trim()
                     If (nextTimerID.Equals(aTimerId_in.Trim())) Then
                         ' The group is re-read by name, so when two groups share a name the first
                         ' of them is returned.
-                        group = GetGroupByName(currentGroup.ChildNodes.Item(0).ChildNodes.Item(0).Value.ToString())
+                        group = GetGroupByName(currentGroup.ChildNodes.Item(0).ChildNodes.Item(0).Value)
                         Return group
                     End If
                 Next
@@ -750,34 +750,34 @@ Public Class TimerManagerHelper
     ''' </summary>
     Private Function ConvertGroupXmlIntoObject(ByVal aGroupXml_in As XmlNode) As GroupProperties
 
-        Dim group = New GroupProperties(aGroupXml_in.ChildNodes(0).ChildNodes(0).Value.ToString())
-        group.EnableGroup = aGroupXml_in.ChildNodes(1).ChildNodes(0).Value.ToString()
+        Dim group = New GroupProperties(aGroupXml_in.ChildNodes(0).ChildNodes(0).Value)
+        group.EnableGroup = aGroupXml_in.ChildNodes(1).ChildNodes(0).Value
 
         If aGroupXml_in.ChildNodes(2).ChildNodes.Count > 0 Then
-            group.TimerIDs = aGroupXml_in.ChildNodes(2).ChildNodes(0).Value.ToString()
+            group.TimerIDs = aGroupXml_in.ChildNodes(2).ChildNodes(0).Value
         Else
             group.TimerIDs = ""
         End If
 
-        group.EvenDays = Convert.ToBoolean(aGroupXml_in.ChildNodes(3).ChildNodes(0).Value.ToString())
-        group.OddDays = Convert.ToBoolean(aGroupXml_in.ChildNodes(4).ChildNodes(0).Value.ToString())
-        group.Skip31st = aGroupXml_in.ChildNodes(5).ChildNodes(0).Value.ToString()
-        group.IntervalWater = Convert.ToBoolean(aGroupXml_in.ChildNodes(6).ChildNodes(0).Value.ToString())
-        group.WaterEvery = Convert.ToInt32(aGroupXml_in.ChildNodes(7).ChildNodes(0).Value.ToString())
-        group.StartIn = Convert.ToInt32(aGroupXml_in.ChildNodes(8).ChildNodes(0).Value.ToString())
-        group.Weekly = Convert.ToBoolean(aGroupXml_in.ChildNodes(9).ChildNodes(0).Value.ToString())
-        group.Sun = aGroupXml_in.ChildNodes(10).ChildNodes(0).Value.ToString()
-        group.Mon = aGroupXml_in.ChildNodes(11).ChildNodes(0).Value.ToString()
-        group.Tue = aGroupXml_in.ChildNodes(12).ChildNodes(0).Value.ToString()
-        group.Wed = aGroupXml_in.ChildNodes(13).ChildNodes(0).Value.ToString()
-        group.Thu = aGroupXml_in.ChildNodes(14).ChildNodes(0).Value.ToString()
-        group.Fri = aGroupXml_in.ChildNodes(15).ChildNodes(0).Value.ToString()
-        group.Sat = aGroupXml_in.ChildNodes(16).ChildNodes(0).Value.ToString()
-        group.StartHr = Convert.ToInt32(aGroupXml_in.ChildNodes(17).ChildNodes(0).Value.ToString())
-        group.StartMin = Convert.ToInt32(aGroupXml_in.ChildNodes(18).ChildNodes(0).Value.ToString())
-        group.DelayMin = Convert.ToInt32(aGroupXml_in.ChildNodes(19).ChildNodes(0).Value.ToString())
-        group.DelaySec = Convert.ToInt32(aGroupXml_in.ChildNodes(20).ChildNodes(0).Value.ToString())
-        group.GroupSeasonalAdjustment = Convert.ToInt32(aGroupXml_in.ChildNodes(21).ChildNodes(0).Value.ToString())
+        group.EvenDays = Convert.ToBoolean(aGroupXml_in.ChildNodes(3).ChildNodes(0).Value)
+        group.OddDays = Convert.ToBoolean(aGroupXml_in.ChildNodes(4).ChildNodes(0).Value)
+        group.Skip31st = aGroupXml_in.ChildNodes(5).ChildNodes(0).Value
+        group.IntervalWater = Convert.ToBoolean(aGroupXml_in.ChildNodes(6).ChildNodes(0).Value)
+        group.WaterEvery = Convert.ToInt32(aGroupXml_in.ChildNodes(7).ChildNodes(0).Value)
+        group.StartIn = Convert.ToInt32(aGroupXml_in.ChildNodes(8).ChildNodes(0).Value)
+        group.Weekly = Convert.ToBoolean(aGroupXml_in.ChildNodes(9).ChildNodes(0).Value)
+        group.Sun = aGroupXml_in.ChildNodes(10).ChildNodes(0).Value
+        group.Mon = aGroupXml_in.ChildNodes(11).ChildNodes(0).Value
+        group.Tue = aGroupXml_in.ChildNodes(12).ChildNodes(0).Value
+        group.Wed = aGroupXml_in.ChildNodes(13).ChildNodes(0).Value
+        group.Thu = aGroupXml_in.ChildNodes(14).ChildNodes(0).Value
+        group.Fri = aGroupXml_in.ChildNodes(15).ChildNodes(0).Value
+        group.Sat = aGroupXml_in.ChildNodes(16).ChildNodes(0).Value
+        group.StartHr = Convert.ToInt32(aGroupXml_in.ChildNodes(17).ChildNodes(0).Value)
+        group.StartMin = Convert.ToInt32(aGroupXml_in.ChildNodes(18).ChildNodes(0).Value)
+        group.DelayMin = Convert.ToInt32(aGroupXml_in.ChildNodes(19).ChildNodes(0).Value)
+        group.DelaySec = Convert.ToInt32(aGroupXml_in.ChildNodes(20).ChildNodes(0).Value)
+        group.GroupSeasonalAdjustment = Convert.ToInt32(aGroupXml_in.ChildNodes(21).ChildNodes(0).Value)
 
         Return group
     End Function
