@@ -29,17 +29,11 @@ Partial Public Class frmSystemSetup
         Try
             If File.Exists(Path + "\weather.csv") Then
                 Dim objReader As New System.IO.StreamReader(Path + "\weather.csv")
-                Dim TempStr As String = ""
                 Dim CsvDate As String = ""
-                Dim ILoopCounter As Integer = 0
                 Dim sLine As String = ""
-                Dim LineCounter As Integer = 0
 
-                Dim arrList As New ArrayList()
                 Do While objReader.EndOfStream <> True
                     sLine = objReader.ReadLine()
-                    LineCounter = LineCounter + 1
-                    arrList.Add(sLine)
                 Loop
                 objReader.Close()
                 ' Only the last line counts. An empty file gives "", which never matches, so the
@@ -66,13 +60,13 @@ Partial Public Class frmSystemSetup
         Main1.WriteLogFile("##########")
         Main1.WriteLogFile("Starting irrigation algorithm ...")
         Dim outPath As String = System.IO.Path.GetDirectoryName(TextBox1.Text)
-        Dim SelectionType As String = TextBox1.Text
+        Dim appPathName As String = TextBox1.Text
         Main1.WriteLogFile("STARTING process of getting weather data from weather application ...")
 
         'start process to read weather data from Irrigation Algorithm and push into weather.csv file for later use
         Try
             Dim proc As New Process()
-            proc.StartInfo.FileName = SelectionType
+            proc.StartInfo.FileName = appPathName
             proc.StartInfo.Arguments = "i"
             proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
 
@@ -130,7 +124,7 @@ Partial Public Class frmSystemSetup
         Main1.WriteLogFile("Irrigation algorithm got weather data into weather.csv file")
         'loop through each timer and update its moisture balance
 
-        Dim BTimerInfo As String = ""
+        Dim TimerID As String = ""
 
         Dim readerTimers As XmlReader = XmlReader.Create(Path + "\XMLFiles\Timers.xml", New XmlReaderSettings())
         Dim dsTimers As New DataSet
@@ -148,17 +142,17 @@ Partial Public Class frmSystemSetup
 
 
         For iTimerCounter As Integer = 0 To Timers - 1
-            BTimerInfo = dsTimers.Tables(0).Rows(iTimerCounter)(0)
+            TimerID = dsTimers.Tables(0).Rows(iTimerCounter)(0)
 
             'Get the soil types from timer database for updating moisture balance
-            Dim readerTS As XmlReader = XmlReader.Create(Path + "\" + BTimerInfo + "TS.xml", New XmlReaderSettings())
+            Dim readerTS As XmlReader = XmlReader.Create(Path + "\" + TimerID + "TS.xml", New XmlReaderSettings())
             'Create  DataSets.
             Dim dsTS As New DataSet
             dsTS.ReadXml(readerTS)
             readerTS.Close()
             ' Opening MB.csv here throws, and aborts the whole routine, if the timer has no MB.csv
             ' yet.
-            Dim Reader2 As New IO.StreamReader(Path & "\" & BTimerInfo & "MB.csv")
+            Dim Reader2 As New IO.StreamReader(Path & "\" & TimerID & "MB.csv")
 
 
             Reader2.Close()
@@ -167,9 +161,9 @@ Partial Public Class frmSystemSetup
             Dim SoilTypeCol(8) As String
             Dim ThetaS(8) As Decimal
             Dim RzDepth(8) As Decimal
-            Dim PwpArea(8) As Decimal
-            Dim SoilTypes(8) As String
-            Dim Kmc1(8) As Double
+            Dim RootDepth(8) As Decimal
+            Dim FactorKeys(8) As String
+            Dim Ks(8) As Double
             Dim Kmc(8) As Double
             Dim Kd(8) As Double
             Dim ThetaWP(8) As Decimal
@@ -178,27 +172,27 @@ Partial Public Class frmSystemSetup
             Dim iCounter As Integer
             Dim iRecordsetCounter As Integer
 
-            SoilTypes(1) = dsTS.Tables(0).Rows(0)(96)
-            SoilTypes(2) = dsTS.Tables(0).Rows(0)(97)
-            SoilTypes(3) = dsTS.Tables(0).Rows(0)(98)
-            SoilTypes(4) = dsTS.Tables(0).Rows(0)(99)
-            SoilTypes(5) = dsTS.Tables(0).Rows(0)(100)
-            SoilTypes(6) = dsTS.Tables(0).Rows(0)(101)
-            SoilTypes(7) = dsTS.Tables(0).Rows(0)(102)
-            SoilTypes(8) = dsTS.Tables(0).Rows(0)(103)
+            FactorKeys(1) = dsTS.Tables(0).Rows(0)(96)
+            FactorKeys(2) = dsTS.Tables(0).Rows(0)(97)
+            FactorKeys(3) = dsTS.Tables(0).Rows(0)(98)
+            FactorKeys(4) = dsTS.Tables(0).Rows(0)(99)
+            FactorKeys(5) = dsTS.Tables(0).Rows(0)(100)
+            FactorKeys(6) = dsTS.Tables(0).Rows(0)(101)
+            FactorKeys(7) = dsTS.Tables(0).Rows(0)(102)
+            FactorKeys(8) = dsTS.Tables(0).Rows(0)(103)
             Dim iRecordsetCounter3 As Integer
             iRecordsetCounter3 = dsKs.Tables(0).Rows.Count
 
             Dim CurrentMonth As Integer = DateTime.Now.Month
 
             For iCounter = 1 To 8
-                Kmc1(iCounter) = 0
+                Ks(iCounter) = 0
                 For iRecordsetCounter = 0 To iRecordsetCounter3 - 1
-                    ' Kmc1 stays 0 unless the station's column 56 to 63 is "1". ks.xml column 0 is
+                    ' Ks stays 0 unless the station's column 56 to 63 is "1". ks.xml column 0 is
                     ' the key and columns 1 to 12 are monthly values picked by the current month.
                     ' The last matching row wins.
-                    If SoilTypes(iCounter).ToString() = dsKs.Tables(0).Rows(iRecordsetCounter)(0) And dsTS.Tables(0).Rows(0)(55 + iCounter) = "1" Then
-                        Kmc1(iCounter) = dsKs.Tables(0).Rows(iRecordsetCounter)(CurrentMonth)
+                    If FactorKeys(iCounter).ToString() = dsKs.Tables(0).Rows(iRecordsetCounter)(0) And dsTS.Tables(0).Rows(0)(55 + iCounter) = "1" Then
+                        Ks(iCounter) = dsKs.Tables(0).Rows(iRecordsetCounter)(CurrentMonth)
                     End If
                 Next
             Next
@@ -207,14 +201,14 @@ Partial Public Class frmSystemSetup
             readerKs.Close()
 
             'Get Kmc from KmcKD file instead of ks file
-            SoilTypes(1) = dsTS.Tables(0).Rows(0)(80)
-            SoilTypes(2) = dsTS.Tables(0).Rows(0)(81)
-            SoilTypes(3) = dsTS.Tables(0).Rows(0)(82)
-            SoilTypes(4) = dsTS.Tables(0).Rows(0)(83)
-            SoilTypes(5) = dsTS.Tables(0).Rows(0)(84)
-            SoilTypes(6) = dsTS.Tables(0).Rows(0)(85)
-            SoilTypes(7) = dsTS.Tables(0).Rows(0)(86)
-            SoilTypes(8) = dsTS.Tables(0).Rows(0)(87)
+            FactorKeys(1) = dsTS.Tables(0).Rows(0)(80)
+            FactorKeys(2) = dsTS.Tables(0).Rows(0)(81)
+            FactorKeys(3) = dsTS.Tables(0).Rows(0)(82)
+            FactorKeys(4) = dsTS.Tables(0).Rows(0)(83)
+            FactorKeys(5) = dsTS.Tables(0).Rows(0)(84)
+            FactorKeys(6) = dsTS.Tables(0).Rows(0)(85)
+            FactorKeys(7) = dsTS.Tables(0).Rows(0)(86)
+            FactorKeys(8) = dsTS.Tables(0).Rows(0)(87)
 
             ' Without KmcKd.xml, Kmc and Kd stay 0, so ETC is 0 and the balance can only rise with
             ' rain.
@@ -227,27 +221,27 @@ Partial Public Class frmSystemSetup
                 For iCounter = 1 To 8
                     Kmc(iCounter) = 0
                     For iRecordsetCounter = 0 To iRecordsetCounter3 - 1
-                        If SoilTypes(iCounter).ToString() = KmcKd.Tables(2).Rows(iRecordsetCounter)(0) Then
+                        If FactorKeys(iCounter).ToString() = KmcKd.Tables(2).Rows(iRecordsetCounter)(0) Then
                             Kmc(iCounter) = KmcKd.Tables(2).Rows(iRecordsetCounter)(1)  'Get Kmc from KmcKD file instead of ks file
                         End If
                     Next
                 Next
 
-                SoilTypes(1) = dsTS.Tables(0).Rows(0)(88)
-                SoilTypes(2) = dsTS.Tables(0).Rows(0)(89)
-                SoilTypes(3) = dsTS.Tables(0).Rows(0)(90)
-                SoilTypes(4) = dsTS.Tables(0).Rows(0)(91)
-                SoilTypes(5) = dsTS.Tables(0).Rows(0)(92)
-                SoilTypes(6) = dsTS.Tables(0).Rows(0)(93)
-                SoilTypes(7) = dsTS.Tables(0).Rows(0)(94)
-                SoilTypes(8) = dsTS.Tables(0).Rows(0)(95)
+                FactorKeys(1) = dsTS.Tables(0).Rows(0)(88)
+                FactorKeys(2) = dsTS.Tables(0).Rows(0)(89)
+                FactorKeys(3) = dsTS.Tables(0).Rows(0)(90)
+                FactorKeys(4) = dsTS.Tables(0).Rows(0)(91)
+                FactorKeys(5) = dsTS.Tables(0).Rows(0)(92)
+                FactorKeys(6) = dsTS.Tables(0).Rows(0)(93)
+                FactorKeys(7) = dsTS.Tables(0).Rows(0)(94)
+                FactorKeys(8) = dsTS.Tables(0).Rows(0)(95)
 
                 iRecordsetCounter3 = KmcKd.Tables(1).Rows.Count
 
                 For iCounter = 1 To 8
                     Kd(iCounter) = 0
                     For iRecordsetCounter = 0 To iRecordsetCounter3 - 1
-                        If SoilTypes(iCounter).ToString() = KmcKd.Tables(1).Rows(iRecordsetCounter)(0) Then
+                        If FactorKeys(iCounter).ToString() = KmcKd.Tables(1).Rows(iRecordsetCounter)(0) Then
                             Kd(iCounter) = KmcKd.Tables(1).Rows(iRecordsetCounter)(1)
                         End If
                     Next
@@ -278,10 +272,10 @@ Partial Public Class frmSystemSetup
                 ' If no name matched, SoilTypeArray keeps whatever index it last held, so another
                 ' soil's values are used.
                 SoilTypeCol(iCounter) = dsSoilTypes.Tables(0).Rows(0)(SoilTypeArray)
-                PwpArea(iCounter) = dsTS.Tables(0).Rows(0)(15 + iCounter)
+                RootDepth(iCounter) = dsTS.Tables(0).Rows(0)(15 + iCounter)
                 ThetaS(iCounter) = SoilTypeCol(iCounter).Split(New Char() {","c}).GetValue(7)
-                ' RzDepth caps the balance. Example: ThetaS 0.1 * PwpArea 12 = 1.2.
-                RzDepth(iCounter) = ThetaS(iCounter) * PwpArea(iCounter)
+                ' RzDepth caps the balance. Example: ThetaS 0.1 * RootDepth 12 = 1.2.
+                RzDepth(iCounter) = ThetaS(iCounter) * RootDepth(iCounter)
                 ThetaWP(iCounter) = SoilTypeCol(iCounter).Split(New Char() {","c}).GetValue(1)
 
                 ' A slope value other than the four labels leaves efficiency at 0, which later
@@ -304,13 +298,13 @@ Partial Public Class frmSystemSetup
 
             For iCounter = 1 To 8
                 ' Any zero factor gives zero ETC. Example: ETo 0.5 * 0.5 * 1.0 * 1.0 = 0.25.
-                ComputedETC(iCounter) = ETo * Kmc1(iCounter) * Kmc(iCounter) * Kd(iCounter)
+                ComputedETC(iCounter) = ETo * Ks(iCounter) * Kmc(iCounter) * Kd(iCounter)
             Next
 
             ' Update MB in the file MB.csv for every cycle timer
             Dim strText1 As String = ""
             'Open the current MB.CSV for reading
-            Dim reader1 As StreamReader = System.IO.File.OpenText(Path & "\" & BTimerInfo & "MB.csv")
+            Dim reader1 As StreamReader = System.IO.File.OpenText(Path & "\" & TimerID & "MB.csv")
             Do While reader1.EndOfStream <> True
                 strText1 = reader1.ReadLine
             Loop
@@ -330,7 +324,7 @@ Partial Public Class frmSystemSetup
             reader1.Close()
 
             'Open the current MB.CSV for appending
-            Dim objWriter As New StreamWriter(Path & "\" & BTimerInfo & "MB.csv", True)
+            Dim objWriter As New StreamWriter(Path & "\" & TimerID & "MB.csv", True)
             Dim mbfinal(8) As Decimal
             Dim runtimeold(8) As Decimal
             runtimeold(1) = 0.0
@@ -401,7 +395,7 @@ Partial Public Class frmSystemSetup
                   & ",0.00,0.00,0.00,0.00,0.00,0.00,0.00,0.00")
 
             objWriter.Close()
-            Main1.WriteLogFile("Timer: " & BTimerInfo & " moisture balance updated")
+            Main1.WriteLogFile("Timer: " & TimerID & " moisture balance updated")
             readerTimers.Close()
         Next iTimerCounter
 
@@ -416,32 +410,32 @@ Partial Public Class frmSystemSetup
         Dim Weekday As Integer = DateTime.Now.DayOfWeek
 
         Dim readerGroups As XmlReader = XmlReader.Create(Path + "\XMLFiles\Groups.xml", New XmlReaderSettings())
-        Dim ds2 As New DataSet
-        ds2.ReadXml(readerGroups)
-        Dim crec As Integer = ds2.Tables(0).Rows.Count()
-        Dim GroupName As String
+        Dim dsGroups As New DataSet
+        dsGroups.ReadXml(readerGroups)
+        Dim Groups As Integer = dsGroups.Tables(0).Rows.Count()
+        Dim GroupTimerIDs As String
         ' With no groups, only the balances are updated.
-        If crec = 0 Then
+        If Groups = 0 Then
             readerGroups.Close()
             Return
         End If
-        For G As Integer = 0 To crec - 1
+        For G As Integer = 0 To Groups - 1
             TodayDay = False
-            If ds2.Tables(0).Rows(G)(1) = "1" Then
+            If dsGroups.Tables(0).Rows(G)(1) = "1" Then
 
 
                 ' The checks are cumulative. Any match sets TodayDay, and only the 31st rule
                 ' clears it, which a later interval or weekday match can set back.
-                If ds2.Tables(0).Rows(G)(3) = "True" And (TodayDate Mod 2 = 0) Then 'Day are either even or odd
+                If dsGroups.Tables(0).Rows(G)(3) = "True" And (TodayDate Mod 2 = 0) Then 'Day are either even or odd
                     TodayDay = True
                 End If
-                If ds2.Tables(0).Rows(G)(4) = "True" And (TodayDate Mod 2 = 1) Then ' Day Are either even or odd
+                If dsGroups.Tables(0).Rows(G)(4) = "True" And (TodayDate Mod 2 = 1) Then ' Day Are either even or odd
                     TodayDay = True
                     ' In odd-day mode with column 5 "1", the 31st is skipped and InitializeTimer
                     ' is called for each of the group's timers, at its port in Timers.xml.
-                    If TodayDate = 31 And ds2.Tables(0).Rows(G)(5) = "1" Then
+                    If TodayDate = 31 And dsGroups.Tables(0).Rows(G)(5) = "1" Then
                         TodayDay = False
-                        For Each SkipTimerID As String In CStr(ds2.Tables(0).Rows(G)(2)).Replace(" ", "").Split(","c)
+                        For Each SkipTimerID As String In CStr(dsGroups.Tables(0).Rows(G)(2)).Replace(" ", "").Split(","c)
                             For iSkip As Integer = 0 To Timers - 1
                                 If SkipTimerID = dsTimers.Tables(0).Rows(iSkip)(0) Then
                                     Call InitializeTimer(SkipTimerID, dsTimers.Tables(0).Rows(iSkip)(2))
@@ -452,62 +446,62 @@ Partial Public Class frmSystemSetup
                 End If
                 ' Column 6 combined with column 8 (later sent as IntervalCount) being "0" makes
                 ' the group due today.
-                If (ds2.Tables(0).Rows(G)(6) = "True") And (ds2.Tables(0).Rows(G)(8) = "0") Then
+                If (dsGroups.Tables(0).Rows(G)(6) = "True") And (dsGroups.Tables(0).Rows(G)(8) = "0") Then
                     TodayDay = True
                 End If
                 ' Weekday mode (column 9) uses columns 10 to 16 for Sunday to Saturday, matching
                 ' DayOfWeek 0 to 6.
-                If ds2.Tables(0).Rows(G)(9) = "True" And ds2.Tables(0).Rows(G)(10) = "1" And Weekday = "0" Then
+                If dsGroups.Tables(0).Rows(G)(9) = "True" And dsGroups.Tables(0).Rows(G)(10) = "1" And Weekday = "0" Then
                     TodayDay = True
                 End If
-                If ds2.Tables(0).Rows(G)(9) = "True" And ds2.Tables(0).Rows(G)(11) = "1" And Weekday = "1" Then
-                    TodayDay = True
-                End If
-
-                If ds2.Tables(0).Rows(G)(9) = "True" And ds2.Tables(0).Rows(G)(12) = "1" And Weekday = "2" Then
+                If dsGroups.Tables(0).Rows(G)(9) = "True" And dsGroups.Tables(0).Rows(G)(11) = "1" And Weekday = "1" Then
                     TodayDay = True
                 End If
 
-                If ds2.Tables(0).Rows(G)(9) = "True" And ds2.Tables(0).Rows(G)(13) = "1" And Weekday = "3" Then
+                If dsGroups.Tables(0).Rows(G)(9) = "True" And dsGroups.Tables(0).Rows(G)(12) = "1" And Weekday = "2" Then
                     TodayDay = True
                 End If
 
-                If ds2.Tables(0).Rows(G)(9) = "True" And ds2.Tables(0).Rows(G)(14) = "1" And Weekday = "4" Then
+                If dsGroups.Tables(0).Rows(G)(9) = "True" And dsGroups.Tables(0).Rows(G)(13) = "1" And Weekday = "3" Then
                     TodayDay = True
                 End If
 
-                If ds2.Tables(0).Rows(G)(9) = "True" And ds2.Tables(0).Rows(G)(15) = "1" And Weekday = "5" Then
+                If dsGroups.Tables(0).Rows(G)(9) = "True" And dsGroups.Tables(0).Rows(G)(14) = "1" And Weekday = "4" Then
                     TodayDay = True
                 End If
 
-                If ds2.Tables(0).Rows(G)(9) = "True" And ds2.Tables(0).Rows(G)(16) = "1" And Weekday = "6" Then
+                If dsGroups.Tables(0).Rows(G)(9) = "True" And dsGroups.Tables(0).Rows(G)(15) = "1" And Weekday = "5" Then
+                    TodayDay = True
+                End If
+
+                If dsGroups.Tables(0).Rows(G)(9) = "True" And dsGroups.Tables(0).Rows(G)(16) = "1" And Weekday = "6" Then
                     TodayDay = True
                 End If
 
                 If TodayDay Then
-                    Dim icycid As Integer
-                    icycid = ds2.Tables(0).Rows(G)(21)
-                    GroupName = ds2.Tables(0).Rows(G)(2)
+                    Dim SeasonalAdjustment As Integer
+                    SeasonalAdjustment = dsGroups.Tables(0).Rows(G)(21)
+                    GroupTimerIDs = dsGroups.Tables(0).Rows(G)(2)
                     'Remove space in between timer names
-                    GroupName = GroupName.Replace(" ", "")
+                    GroupTimerIDs = GroupTimerIDs.Replace(" ", "")
                     Dim GroupTimerArray() As String
-                    GroupTimerArray = GroupName.Split(","c)
+                    GroupTimerArray = GroupTimerIDs.Split(","c)
                     Dim GroupLength As Integer = GroupTimerArray.Length
                     Dim readerTimers3 As XmlReader = XmlReader.Create(Path + "\XMLFiles\Timers.xml", New XmlReaderSettings())
                     Dim dsTimers3 As New DataSet
                     dsTimers3.ReadXml(readerTimers3)
                     Dim Timers3 As Integer = dsTimers3.Tables(0).Rows.Count
-                    Dim GroupTimersAddress(GroupLength) As String
+                    Dim GroupTimerPorts(GroupLength) As String
 
-                    Main1.WriteLogFile("Irrigation algorithm developing irrigation schedules for Group: " & ds2.Tables(0).Rows(G)(0) & " there are " & GroupLength & " timers in this group.")
-                    For iG4 As Integer = 0 To GroupLength - 1
+                    Main1.WriteLogFile("Irrigation algorithm developing irrigation schedules for Group: " & dsGroups.Tables(0).Rows(G)(0) & " there are " & GroupLength & " timers in this group.")
+                    For iGroupTimer As Integer = 0 To GroupLength - 1
                         'The following loop needs to be done to loop through  the original timer file
-                        For iG5 As Integer = 0 To Timers3 - 1
+                        For iTimer As Integer = 0 To Timers3 - 1
 
                             ' A name with no match leaves its address as Nothing. If names repeat,
                             ' the last match wins.
-                            If (GroupTimerArray(iG4) = dsTimers3.Tables(0).Rows(iG5)(0)) Then
-                                GroupTimersAddress(iG4) = dsTimers3.Tables(0).Rows(iG5)(2)
+                            If (GroupTimerArray(iGroupTimer) = dsTimers3.Tables(0).Rows(iTimer)(0)) Then
+                                GroupTimerPorts(iGroupTimer) = dsTimers3.Tables(0).Rows(iTimer)(2)
                             End If
                         Next
                     Next
@@ -527,17 +521,17 @@ Partial Public Class frmSystemSetup
                         Dim SoilTypeCol(8) As String
                         Dim ThetaS(8) As Decimal
                         Dim RzDepth(8) As Decimal
-                        Dim PwpArea(8) As Decimal
+                        Dim RootDepth(8) As Decimal
                         Dim ThetaWP(8) As Decimal
                         Dim ApplicationEfficiency(8) As Decimal
-                        BTimerInfo = GroupTimerArray(iGroupTimer)
-                        Dim TimerAddress As String = GroupTimersAddress(iGroupTimer)
+                        TimerID = GroupTimerArray(iGroupTimer)
+                        Dim TimerPort As String = GroupTimerPorts(iGroupTimer)
 
                         'Open the current MB.CSV for reading
                         Dim strText1 As String = ""
                         ' The last MB.csv line is the row the balance loop above appended today,
                         ' so mbinitial here is today's clamped final balance.
-                        Dim reader1 As StreamReader = System.IO.File.OpenText(Path & "\" & BTimerInfo & "MB.csv")
+                        Dim reader1 As StreamReader = System.IO.File.OpenText(Path & "\" & TimerID & "MB.csv")
                         Do While reader1.EndOfStream <> True
                             strText1 = reader1.ReadLine
                         Loop
@@ -551,7 +545,7 @@ Partial Public Class frmSystemSetup
                         mbinitial(8) = strText1.Split(New Char() {","c}).GetValue(40)
                         reader1.Close()
 
-                        Dim readerTS As XmlReader = XmlReader.Create(Path + "\" + BTimerInfo + "TS.xml", New XmlReaderSettings())
+                        Dim readerTS As XmlReader = XmlReader.Create(Path + "\" + TimerID + "TS.xml", New XmlReaderSettings())
                         Dim dsTS As New DataSet
                         dsTS.ReadXml(readerTS)
                         readerTS.Close()
@@ -573,9 +567,9 @@ Partial Public Class frmSystemSetup
                             Next
 
                             SoilTypeCol(iStation) = dsSoilTypes.Tables(0).Rows(0)(SoilTypeArray)
-                            PwpArea(iStation) = dsTS.Tables(0).Rows(0)(15 + iStation)
+                            RootDepth(iStation) = dsTS.Tables(0).Rows(0)(15 + iStation)
                             ThetaS(iStation) = SoilTypeCol(iStation).Split(New Char() {","c}).GetValue(7)
-                            RzDepth(iStation) = ThetaS(iStation) * PwpArea(iStation)
+                            RzDepth(iStation) = ThetaS(iStation) * RootDepth(iStation)
                             ThetaWP(iStation) = SoilTypeCol(iStation).Split(New Char() {","c}).GetValue(1)
 
                             Select Case dsTS.Tables(0).Rows(0)(iStation + 64 - 1)
@@ -598,19 +592,19 @@ Partial Public Class frmSystemSetup
                         For iStation As Integer = 1 To 8
                             StationArea(iStation) = dsTS.Tables(0).Rows(0)(7 + iStation)
                         Next
-                        Dim AreaPercent(8) As Decimal
+                        Dim StationEfficiency(8) As Decimal
                         For iStation As Integer = 1 To 8
-                            AreaPercent(iStation) = dsTS.Tables(0).Rows(0)(31 + iStation)
+                            StationEfficiency(iStation) = dsTS.Tables(0).Rows(0)(31 + iStation)
                         Next
 
                         ' precipitation rate
                         Dim PrecipitationRate(8) As Decimal
                         For iStation As Integer = 1 To 8
-                            ' StationArea / (AreaPercent * 0.01) scales the area by its
-                            ' percentage. Example: flow 10, area 500, percent 50 gives 96.25 * 10
-                            ' / 1000 = 0.9625. Area and percent must be nonzero, or the Decimal
-                            ' division throws.
-                            PrecipitationRate(iStation) = 96.25 * StationFlow(iStation) / (StationArea(iStation) / (AreaPercent(iStation) * 0.01))
+                            ' StationArea / (StationEfficiency * 0.01) scales the area by the
+                            ' efficiency percent. Example: flow 10, area 500, efficiency 50 gives
+                            ' 96.25 * 10 / 1000 = 0.9625. Area and efficiency must be nonzero, or
+                            ' the Decimal division throws.
+                            PrecipitationRate(iStation) = 96.25 * StationFlow(iStation) / (StationArea(iStation) / (StationEfficiency(iStation) * 0.01))
                         Next
 
                         Dim ExtraRunTime(7) As Decimal
@@ -665,9 +659,9 @@ Partial Public Class frmSystemSetup
                         Next
 
                         For iStation As Integer = 0 To 7
-                            ' Example: 30 extra minutes, 50 percent (column 120) and icycid 80
-                            ' give Int(30 * 0.5 * 0.8) = 12.
-                            ExtraRunTime(iStation) = Int(ExtraRunTime(iStation) * (ExtraRunTimePercent / 100) * (icycid / 100))
+                            ' Example: 30 extra minutes, 50 percent (column 120) and a seasonal
+                            ' adjustment of 80 give Int(30 * 0.5 * 0.8) = 12.
+                            ExtraRunTime(iStation) = Int(ExtraRunTime(iStation) * (ExtraRunTimePercent / 100) * (SeasonalAdjustment / 100))
                         Next
 
                         For iStation As Integer = 0 To 7
@@ -687,7 +681,7 @@ Partial Public Class frmSystemSetup
                             End If
                         Next
 
-                        Main1.WriteLogFile("Timer: " & BTimerInfo & " Station gross run times, 1->" & GrossRunTime(0) _
+                        Main1.WriteLogFile("Timer: " & TimerID & " Station gross run times, 1->" & GrossRunTime(0) _
                                            & " 2->" & GrossRunTime(1) _
                                            & " 3->" & GrossRunTime(2) _
                                            & " 4->" & GrossRunTime(3) _
@@ -703,7 +697,7 @@ Partial Public Class frmSystemSetup
                             WaterUsed(iStation) = Format(GrossRunTime(iStation - 1) * StationFlow(iStation), "0.00")
                         Next
 
-                        Main1.WriteLogFile("Timer: " & BTimerInfo & " Water used for stations, 1->" & WaterUsed(1) _
+                        Main1.WriteLogFile("Timer: " & TimerID & " Water used for stations, 1->" & WaterUsed(1) _
                                            & " 2->" & WaterUsed(2) _
                                            & " 3->" & WaterUsed(3) _
                                            & " 4->" & WaterUsed(4) _
@@ -722,19 +716,19 @@ Partial Public Class frmSystemSetup
                             End If
                         Next
 
-                        Dim FPeriodHr As Short = ds2.Tables(0).Rows(G)(19)
-                        Dim FPeriodMn As Short = ds2.Tables(0).Rows(G)(20)
-                        Dim FTimesStart As Integer
-                        Dim FTimesEnd As Integer
+                        Dim StationDelayMin As Short = dsGroups.Tables(0).Rows(G)(19)
+                        Dim StationDelaySec As Short = dsGroups.Tables(0).Rows(G)(20)
+                        Dim StartHr As Integer
+                        Dim StartMin As Integer
                         ' The first timer in the group starts at the group's hour (column 17) and
                         ' minute (column 18). Each later timer starts at the rounded end of the
                         ' previous timer's program C, read back from StartTime.
                         If iGroupTimer = 0 Then
-                            FTimesStart = ds2.Tables(0).Rows(G)(17)
-                            FTimesEnd = ds2.Tables(0).Rows(G)(18)
+                            StartHr = dsGroups.Tables(0).Rows(G)(17)
+                            StartMin = dsGroups.Tables(0).Rows(G)(18)
                         Else
-                            FTimesStart = CInt(StartTime.ToString("HH"))
-                            FTimesEnd = CInt(StartTime.ToString("mm"))
+                            StartHr = CInt(StartTime.ToString("HH"))
+                            StartMin = CInt(StartTime.ToString("mm"))
                         End If
 
                         'Station run times of the programs A, B and C
@@ -901,13 +895,13 @@ Partial Public Class frmSystemSetup
                             ' for an idle station at the second check, so idle stations add
                             ' nothing.
                             If StationH Or Not (StationM = 0) Then
-                                ' FPeriodHr is added as minutes and FPeriodMn as seconds. The
-                                ' end-time and start-time loops below do the same, and the totals
-                                ' stay consistent only while all of them match.
-                                StationM = StationM + FPeriodHr
+                                ' The group's delay between stations is added. The end-time and
+                                ' start-time loops below do the same, and the totals stay
+                                ' consistent only while all of them match.
+                                StationM = StationM + StationDelayMin
                             End If
                             If StationH Or Not (StationM = 0) Then
-                                StationS = StationS + FPeriodMn
+                                StationS = StationS + StationDelaySec
                             End If
                             TimeA = TimeA.AddHours(StationH)
                             TimeA = TimeA.AddMinutes(StationM)
@@ -936,10 +930,10 @@ Partial Public Class frmSystemSetup
                             StationM = CShort(BTime(iStation + 1).Substring(3, 2))
                             StationS = CShort(BTime(iStation + 1).Substring(6, 2))
                             If StationH Or Not (StationM = 0) Then
-                                StationM = StationM + FPeriodHr
+                                StationM = StationM + StationDelayMin
                             End If
                             If StationH Or Not (StationM = 0) Then
-                                StationS = StationS + FPeriodMn
+                                StationS = StationS + StationDelaySec
                             End If
                             TimeB = TimeB.AddHours(StationH)
                             TimeB = TimeB.AddMinutes(StationM)
@@ -964,10 +958,10 @@ Partial Public Class frmSystemSetup
                             StationM = CShort(CTime(iStation + 1).Substring(3, 2))
                             StationS = CShort(CTime(iStation + 1).Substring(6, 2))
                             If StationH Or Not (StationM = 0) Then
-                                StationM = StationM + FPeriodHr
+                                StationM = StationM + StationDelayMin
                             End If
                             If StationH Or Not (StationM = 0) Then
-                                StationS = StationS + FPeriodMn
+                                StationS = StationS + StationDelaySec
                             End If
                             TimeC = TimeC.AddHours(StationH)
                             TimeC = TimeC.AddMinutes(StationM)
@@ -1004,10 +998,10 @@ Partial Public Class frmSystemSetup
                             End If
                             AEndTimes(iStation) = AEnd.ToString("HH:mm:ss")
                             If StationH + StationM <> 0 Then
-                                AEnd = AEnd.AddMinutes(FPeriodHr)
+                                AEnd = AEnd.AddMinutes(StationDelayMin)
                             End If
                             If StationH + StationM <> 0 Then
-                                AEnd = AEnd.AddSeconds(FPeriodMn)
+                                AEnd = AEnd.AddSeconds(StationDelaySec)
                             End If
                             If iStation <> 8 Then
                                 AEndTimes(iStation + 1) = AEnd.ToString("HH:mm:ss")
@@ -1028,10 +1022,10 @@ Partial Public Class frmSystemSetup
                             StationM = CShort(BTime(iStation).Substring(3, 2))
                             StationS = CShort(BTime(iStation).Substring(6, 2))
                             If StationH + StationM <> 0 Then
-                                BStart = BStart.AddMinutes(FPeriodHr)
+                                BStart = BStart.AddMinutes(StationDelayMin)
                             End If
                             If StationH + StationM <> 0 Then
-                                BStart = BStart.AddSeconds(FPeriodMn)
+                                BStart = BStart.AddSeconds(StationDelaySec)
                             End If
                             BStart = BStart.AddHours(StationH)
                             BStart = BStart.AddMinutes(StationM)
@@ -1098,10 +1092,10 @@ Partial Public Class frmSystemSetup
                             End If
                             BEndTimes(iStation) = BEnd.ToString("HH:mm:ss")
                             If StationH + StationM <> 0 Then
-                                BEnd = BEnd.AddMinutes(FPeriodHr)
+                                BEnd = BEnd.AddMinutes(StationDelayMin)
                             End If
                             If StationH + StationM <> 0 Then
-                                BEnd = BEnd.AddSeconds(FPeriodMn)
+                                BEnd = BEnd.AddSeconds(StationDelaySec)
                             End If
                             If iStation <> 8 Then
                                 BEndTimes(iStation + 1) = BEnd.ToString("HH:mm:ss")
@@ -1122,10 +1116,10 @@ Partial Public Class frmSystemSetup
                             StationM = CShort(CTime(iStation).Substring(3, 2))
                             StationS = CShort(CTime(iStation).Substring(6, 2))
                             If StationH + StationM <> 0 Then
-                                CStart = CStart.AddMinutes(FPeriodHr)
+                                CStart = CStart.AddMinutes(StationDelayMin)
                             End If
                             If StationH + StationM <> 0 Then
-                                CStart = CStart.AddSeconds(FPeriodMn)
+                                CStart = CStart.AddSeconds(StationDelaySec)
                             End If
                             CStart = CStart.AddHours(StationH)
                             CStart = CStart.AddMinutes(StationM)
@@ -1163,8 +1157,8 @@ Partial Public Class frmSystemSetup
                         Dim ATimeStart As New DateTime(0)
                         ATimeStart = CDate(ATime(0))
                         If StartIndex = 0 Then
-                            ATimeStart = ATimeStart.AddHours(FTimesStart)
-                            ATimeStart = ATimeStart.AddMinutes(FTimesEnd)
+                            ATimeStart = ATimeStart.AddHours(StartHr)
+                            ATimeStart = ATimeStart.AddMinutes(StartMin)
                         Else
                             ATimeStart = ATimeStart.AddHours(StartTime.Hour)
                             ATimeStart = ATimeStart.AddMinutes(StartTime.Minute)
@@ -1174,8 +1168,8 @@ Partial Public Class frmSystemSetup
                         Dim ATimeEnd As New DateTime(0)
                         ATimeEnd = CDate(ATime(9))
                         If StartIndex = 0 Then
-                            ATimeEnd = ATimeEnd.AddHours(FTimesStart)
-                            ATimeEnd = ATimeEnd.AddMinutes(FTimesEnd)
+                            ATimeEnd = ATimeEnd.AddHours(StartHr)
+                            ATimeEnd = ATimeEnd.AddMinutes(StartMin)
                         Else
                             ATimeEnd = ATimeEnd.AddHours(StartTime.Hour)
                             ATimeEnd = ATimeEnd.AddMinutes(StartTime.Minute)
@@ -1185,8 +1179,8 @@ Partial Public Class frmSystemSetup
                         Dim BTimeStart As New DateTime(0)
                         BTimeStart = CDate(BTime(0))
                         If StartIndex = 0 Then
-                            BTimeStart = BTimeStart.AddHours(FTimesStart)
-                            BTimeStart = BTimeStart.AddMinutes(FTimesEnd)
+                            BTimeStart = BTimeStart.AddHours(StartHr)
+                            BTimeStart = BTimeStart.AddMinutes(StartMin)
                         Else
                             BTimeStart = BTimeStart.AddHours(StartTime.Hour)
                             BTimeStart = BTimeStart.AddMinutes(StartTime.Minute)
@@ -1196,8 +1190,8 @@ Partial Public Class frmSystemSetup
                         Dim BTimeEnd As New DateTime(0)
                         BTimeEnd = CDate(BTime(9))
                         If StartIndex = 0 Then
-                            BTimeEnd = BTimeEnd.AddHours(FTimesStart)
-                            BTimeEnd = BTimeEnd.AddMinutes(FTimesEnd)
+                            BTimeEnd = BTimeEnd.AddHours(StartHr)
+                            BTimeEnd = BTimeEnd.AddMinutes(StartMin)
                         Else
                             BTimeEnd = BTimeEnd.AddHours(StartTime.Hour)
                             BTimeEnd = BTimeEnd.AddMinutes(StartTime.Minute)
@@ -1207,8 +1201,8 @@ Partial Public Class frmSystemSetup
                         Dim CTimeStart As New DateTime(0)
                         CTimeStart = CDate(CTime(0))
                         If StartIndex = 0 Then
-                            CTimeStart = CTimeStart.AddHours(FTimesStart)
-                            CTimeStart = CTimeStart.AddMinutes(FTimesEnd)
+                            CTimeStart = CTimeStart.AddHours(StartHr)
+                            CTimeStart = CTimeStart.AddMinutes(StartMin)
                         Else
                             CTimeStart = CTimeStart.AddHours(StartTime.Hour)
                             CTimeStart = CTimeStart.AddMinutes(StartTime.Minute)
@@ -1218,8 +1212,8 @@ Partial Public Class frmSystemSetup
                         Dim CTimeEnd As New DateTime(0)
                         CTimeEnd = CDate(CTime(9))
                         If StartIndex = 0 Then
-                            CTimeEnd = CTimeEnd.AddHours(FTimesStart)
-                            CTimeEnd = CTimeEnd.AddMinutes(FTimesEnd)
+                            CTimeEnd = CTimeEnd.AddHours(StartHr)
+                            CTimeEnd = CTimeEnd.AddMinutes(StartMin)
                         Else
                             CTimeEnd = CTimeEnd.AddHours(StartTime.Hour)
                             CTimeEnd = CTimeEnd.AddMinutes(StartTime.Minute)
@@ -1245,32 +1239,32 @@ Partial Public Class frmSystemSetup
                         runtimeold(6) = 0.0
                         runtimeold(7) = 0.0
                         runtimeold(8) = 0.0
-                        UpDateMB(BTimerInfo, PrecipitationRate, GrossRunTime, runtimeold, mbinitial, Path, RzDepth, WaterUsed)
-                        Main1.WriteLogFile("Timer: " & BTimerInfo & " Updated moisture balance based on newly developed irrigation schedules")
+                        UpDateMB(TimerID, PrecipitationRate, GrossRunTime, runtimeold, mbinitial, Path, RzDepth, WaterUsed)
+                        Main1.WriteLogFile("Timer: " & TimerID & " Updated moisture balance based on newly developed irrigation schedules")
 
                         ' Later checks override earlier ones: weekday 8, even 4, odd 2, column 6
                         ' gives 1, and none gives 0.
                         Dim DayMode As Byte = 0
-                        If ds2.Tables(0).Rows(G)(6) = "True" Then
+                        If dsGroups.Tables(0).Rows(G)(6) = "True" Then
                             DayMode = 1
                         End If
-                        If ds2.Tables(0).Rows(G)(4) = "True" Then
+                        If dsGroups.Tables(0).Rows(G)(4) = "True" Then
                             DayMode = 2
                         End If
-                        If ds2.Tables(0).Rows(G)(3) = "True" Then
+                        If dsGroups.Tables(0).Rows(G)(3) = "True" Then
                             DayMode = 4
                         End If
-                        If ds2.Tables(0).Rows(G)(9) = "True" Then
+                        If dsGroups.Tables(0).Rows(G)(9) = "True" Then
                             DayMode = 8
                         End If
 
-                        Dim DaySunday As Boolean = ds2.Tables(0).Rows(G)(10)
-                        Dim DayMonday As Boolean = ds2.Tables(0).Rows(G)(11)
-                        Dim DayTuesday As Boolean = ds2.Tables(0).Rows(G)(12)
-                        Dim DayWednesday As Boolean = ds2.Tables(0).Rows(G)(13)
-                        Dim DayThursday As Boolean = ds2.Tables(0).Rows(G)(14)
-                        Dim DayFriday As Boolean = ds2.Tables(0).Rows(G)(15)
-                        Dim DaySaturday As Boolean = ds2.Tables(0).Rows(G)(16)
+                        Dim DaySunday As Boolean = dsGroups.Tables(0).Rows(G)(10)
+                        Dim DayMonday As Boolean = dsGroups.Tables(0).Rows(G)(11)
+                        Dim DayTuesday As Boolean = dsGroups.Tables(0).Rows(G)(12)
+                        Dim DayWednesday As Boolean = dsGroups.Tables(0).Rows(G)(13)
+                        Dim DayThursday As Boolean = dsGroups.Tables(0).Rows(G)(14)
+                        Dim DayFriday As Boolean = dsGroups.Tables(0).Rows(G)(15)
+                        Dim DaySaturday As Boolean = dsGroups.Tables(0).Rows(G)(16)
                         ' Bit 0 is not used: Sunday is 2 through Saturday 128. Example: Sunday and
                         ' Wednesday give 2 + 16 = 18.
                         Dim WeekDays As Byte = 0
@@ -1297,84 +1291,85 @@ Partial Public Class frmSystemSetup
                         End If
 
                         ' These Byte conversions throw on values outside 0 to 255.
-                        Dim IntervalDays As Byte = ds2.Tables(0).Rows(G)(7)
-                        Dim IntervalCount As Byte = ds2.Tables(0).Rows(G)(8)
-                        Dim PeriodHr As Byte = ds2.Tables(0).Rows(G)(19)
-                        Dim PeriodMn As Byte = ds2.Tables(0).Rows(G)(20)
+                        Dim IntervalDays As Byte = dsGroups.Tables(0).Rows(G)(7)
+                        Dim IntervalCount As Byte = dsGroups.Tables(0).Rows(G)(8)
+                        Dim DelayMin As Byte = dsGroups.Tables(0).Rows(G)(19)
+                        Dim DelaySec As Byte = dsGroups.Tables(0).Rows(G)(20)
 
-                        Dim StationFlagA1 As Boolean = dsTS.Tables(0).Rows(0)(40)
-                        Dim StationFlagA2 As Boolean = dsTS.Tables(0).Rows(0)(41)
-                        Dim StationFlagA3 As Boolean = dsTS.Tables(0).Rows(0)(42)
-                        Dim StationFlagA4 As Boolean = dsTS.Tables(0).Rows(0)(43)
-                        Dim StationFlagA5 As Boolean = dsTS.Tables(0).Rows(0)(44)
-                        Dim StationFlagA6 As Boolean = dsTS.Tables(0).Rows(0)(45)
-                        Dim StationFlagA7 As Boolean = dsTS.Tables(0).Rows(0)(46)
-                        Dim StationFlagA8 As Boolean = dsTS.Tables(0).Rows(0)(47)
+                        Dim PumpFlag1 As Boolean = dsTS.Tables(0).Rows(0)(40)
+                        Dim PumpFlag2 As Boolean = dsTS.Tables(0).Rows(0)(41)
+                        Dim PumpFlag3 As Boolean = dsTS.Tables(0).Rows(0)(42)
+                        Dim PumpFlag4 As Boolean = dsTS.Tables(0).Rows(0)(43)
+                        Dim PumpFlag5 As Boolean = dsTS.Tables(0).Rows(0)(44)
+                        Dim PumpFlag6 As Boolean = dsTS.Tables(0).Rows(0)(45)
+                        Dim PumpFlag7 As Boolean = dsTS.Tables(0).Rows(0)(46)
+                        Dim PumpFlag8 As Boolean = dsTS.Tables(0).Rows(0)(47)
                         ' Station 1 is bit value 1 through station 8 at 128, from columns 40 to 47
-                        ' for A (48 to 55 for B). Example: stations 1 and 3 give 5.
-                        Dim StationBitsA As Byte = 0
-                        If StationFlagA1 = "1" Then
-                            StationBitsA = StationBitsA + 1
+                        ' for the pump (48 to 55 for the master valve). Example: stations 1 and 3
+                        ' give 5.
+                        Dim PumpBits As Byte = 0
+                        If PumpFlag1 = "1" Then
+                            PumpBits = PumpBits + 1
                         End If
-                        If StationFlagA2 = "1" Then
-                            StationBitsA = StationBitsA + 2
+                        If PumpFlag2 = "1" Then
+                            PumpBits = PumpBits + 2
                         End If
-                        If StationFlagA3 = "1" Then
-                            StationBitsA = StationBitsA + 4
+                        If PumpFlag3 = "1" Then
+                            PumpBits = PumpBits + 4
                         End If
-                        If StationFlagA4 = "1" Then
-                            StationBitsA = StationBitsA + 8
+                        If PumpFlag4 = "1" Then
+                            PumpBits = PumpBits + 8
                         End If
-                        If StationFlagA5 = "1" Then
-                            StationBitsA = StationBitsA + 16
+                        If PumpFlag5 = "1" Then
+                            PumpBits = PumpBits + 16
                         End If
-                        If StationFlagA6 = "1" Then
-                            StationBitsA = StationBitsA + 32
+                        If PumpFlag6 = "1" Then
+                            PumpBits = PumpBits + 32
                         End If
-                        If StationFlagA7 = "1" Then
-                            StationBitsA = StationBitsA + 64
+                        If PumpFlag7 = "1" Then
+                            PumpBits = PumpBits + 64
                         End If
-                        If StationFlagA8 = "1" Then
-                            StationBitsA = StationBitsA + 128
-                        End If
-
-                        Dim StationFlagB1 As Boolean = dsTS.Tables(0).Rows(0)(48)
-                        Dim StationFlagB2 As Boolean = dsTS.Tables(0).Rows(0)(49)
-                        Dim StationFlagB3 As Boolean = dsTS.Tables(0).Rows(0)(50)
-                        Dim StationFlagB4 As Boolean = dsTS.Tables(0).Rows(0)(51)
-                        Dim StationFlagB5 As Boolean = dsTS.Tables(0).Rows(0)(52)
-                        Dim StationFlagB6 As Boolean = dsTS.Tables(0).Rows(0)(53)
-                        Dim StationFlagB7 As Boolean = dsTS.Tables(0).Rows(0)(54)
-                        Dim StationFlagB8 As Boolean = dsTS.Tables(0).Rows(0)(55)
-                        Dim StationBitsB As Byte = 0
-                        If StationFlagB1 = "1" Then
-                            StationBitsB = StationBitsB + 1
-                        End If
-                        If StationFlagB2 = "1" Then
-                            StationBitsB = StationBitsB + 2
-                        End If
-                        If StationFlagB3 = "1" Then
-                            StationBitsB = StationBitsB + 4
-                        End If
-                        If StationFlagB4 = "1" Then
-                            StationBitsB = StationBitsB + 8
-                        End If
-                        If StationFlagB5 = "1" Then
-                            StationBitsB = StationBitsB + 16
-                        End If
-                        If StationFlagB6 = "1" Then
-                            StationBitsB = StationBitsB + 32
-                        End If
-                        If StationFlagB7 = "1" Then
-                            StationBitsB = StationBitsB + 64
-                        End If
-                        If StationFlagB8 = "1" Then
-                            StationBitsB = StationBitsB + 128
+                        If PumpFlag8 = "1" Then
+                            PumpBits = PumpBits + 128
                         End If
 
-                        Main1.WriteLogFile("Timer: " & BTimerInfo & " Program start times for A / B / C -> " & ATime(0) & " / " & BTime(0) & " / " & CTime(0))
+                        Dim MasterValveFlag1 As Boolean = dsTS.Tables(0).Rows(0)(48)
+                        Dim MasterValveFlag2 As Boolean = dsTS.Tables(0).Rows(0)(49)
+                        Dim MasterValveFlag3 As Boolean = dsTS.Tables(0).Rows(0)(50)
+                        Dim MasterValveFlag4 As Boolean = dsTS.Tables(0).Rows(0)(51)
+                        Dim MasterValveFlag5 As Boolean = dsTS.Tables(0).Rows(0)(52)
+                        Dim MasterValveFlag6 As Boolean = dsTS.Tables(0).Rows(0)(53)
+                        Dim MasterValveFlag7 As Boolean = dsTS.Tables(0).Rows(0)(54)
+                        Dim MasterValveFlag8 As Boolean = dsTS.Tables(0).Rows(0)(55)
+                        Dim MasterValveBits As Byte = 0
+                        If MasterValveFlag1 = "1" Then
+                            MasterValveBits = MasterValveBits + 1
+                        End If
+                        If MasterValveFlag2 = "1" Then
+                            MasterValveBits = MasterValveBits + 2
+                        End If
+                        If MasterValveFlag3 = "1" Then
+                            MasterValveBits = MasterValveBits + 4
+                        End If
+                        If MasterValveFlag4 = "1" Then
+                            MasterValveBits = MasterValveBits + 8
+                        End If
+                        If MasterValveFlag5 = "1" Then
+                            MasterValveBits = MasterValveBits + 16
+                        End If
+                        If MasterValveFlag6 = "1" Then
+                            MasterValveBits = MasterValveBits + 32
+                        End If
+                        If MasterValveFlag7 = "1" Then
+                            MasterValveBits = MasterValveBits + 64
+                        End If
+                        If MasterValveFlag8 = "1" Then
+                            MasterValveBits = MasterValveBits + 128
+                        End If
+
+                        Main1.WriteLogFile("Timer: " & TimerID & " Program start times for A / B / C -> " & ATime(0) & " / " & BTime(0) & " / " & CTime(0))
                         Main1.WriteLogFile("...")
-                        UpDateTimer(BTimerInfo, TimerAddress, ATime, BTime, CTime, DayMode, PeriodHr, PeriodMn, WeekDays, StationBitsA, StationBitsB, IntervalDays, IntervalCount)
+                        UpDateTimer(TimerID, TimerPort, ATime, BTime, CTime, DayMode, DelayMin, DelaySec, WeekDays, PumpBits, MasterValveBits, IntervalDays, IntervalCount)
                         readerTS.Close()
                     Next iGroupTimer
                 End If
