@@ -6,7 +6,7 @@ Imports System.IO.Ports
 Partial Public Class frmSystemSetup
     Inherits System.Windows.Forms.Form
 
-#Region "Read Nrain gauge data"
+#Region "Read rain gauge data"
 
     Public Sub GetRainGaugeData()
         'Function to read the sensor's Address from the serial port
@@ -18,7 +18,7 @@ Partial Public Class frmSystemSetup
         'Open serial port to poll the sensor
         Dim myDir As String = System.IO.Path.GetDirectoryName( _
          System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim pastWriter As New SerialPort
+        Dim ComPort As New SerialPort
         Dim DS As DataSet
         Dim abAddress(3) As Byte
         Dim PollAddress As String
@@ -42,7 +42,7 @@ Partial Public Class frmSystemSetup
             ' the port. With no match, PortName keeps the SerialPort default.
             For d = 0 To (c - 1)
                 If PollAddress = DS1.Tables(0).Rows(d).Item(0) Then
-                    pastWriter.PortName = DS1.Tables(0).Rows(d).Item(2)
+                    ComPort.PortName = DS1.Tables(0).Rows(d).Item(2)
                 End If
             Next
             timerReader.Close()
@@ -70,14 +70,14 @@ Partial Public Class frmSystemSetup
             Dim threashold As Decimal
 
             'Once open close it 
-            pastWriter.Open()
+            ComPort.Open()
             ' Stale input is cleared before the poll is sent, so that only the reply counts toward
             ' the two-byte check below.
-            pastWriter.DiscardInBuffer()
-            pastWriter.DiscardOutBuffer()
-            pastWriter.BaudRate = 2400
-            pastWriter.Parity = Parity.None
-            pastWriter.StopBits = StopBits.One
+            ComPort.DiscardInBuffer()
+            ComPort.DiscardOutBuffer()
+            ComPort.BaudRate = 2400
+            ComPort.Parity = Parity.None
+            ComPort.StopBits = StopBits.One
             Dim writeBuffer() As Byte = New Byte(4) {}
             writeBuffer(0) = abAddress(0)
             writeBuffer(1) = abAddress(1)
@@ -85,7 +85,7 @@ Partial Public Class frmSystemSetup
             writeBuffer(3) = &H80
             writeBuffer(4) = 0
 
-            pastWriter.Write(writeBuffer, 0, 5)
+            ComPort.Write(writeBuffer, 0, 5)
 
             ' specify Wait cursor 
             Me.Cursor = Cursors.WaitCursor
@@ -95,34 +95,34 @@ Partial Public Class frmSystemSetup
             ' stops early only when exactly two bytes are waiting.
             For o As Integer = 10 To 0 Step -1
                 System.Threading.Thread.Sleep(1000)
-                If pastWriter.BytesToRead = 2 Then
+                If ComPort.BytesToRead = 2 Then
                     Exit For
                 End If
             Next
 
             ' Any count other than two, including more than two, is treated as no reply.
-            If pastWriter.BytesToRead <> 2 Then
+            If ComPort.BytesToRead <> 2 Then
                 MessageBox.Show("Unable to connect to sprinkler timer.", "Serial Port Read Error")
                 Me.Cursor = Cursors.Default
                 'close the com after the error 
-                pastWriter.Close()
+                ComPort.Close()
                 Exit Sub
             End If
 
             Me.Cursor = Cursors.Default
 
-            Dim readBufferl(2) As Byte
-            pastWriter.Read(readBufferl, 0, 2)
+            Dim readBuffer(2) As Byte
+            ComPort.Read(readBuffer, 0, 2)
 
-            pastWriter.Close()
+            ComPort.Close()
 
-            MSB = readBufferl(0)
-            LSB = readBufferl(1)
+            MSB = readBuffer(0)
+            LSB = readBuffer(1)
             ' The first byte goes in without padding and the second is padded to two digits, so
             ' together they form one number. For example, 01 and 2C give "12C", which is 300 tips.
-            LSB1 = MSB.ToString("X")
-            MSB1 = LSB.ToString("X2")
-            total = Integer.Parse(LSB1 & MSB1, System.Globalization.NumberStyles.HexNumber)
+            MSB1 = MSB.ToString("X")
+            LSB1 = LSB.ToString("X2")
+            total = Integer.Parse(MSB1 & LSB1, System.Globalization.NumberStyles.HexNumber)
             'Then calculate
 
             ActualCapacity = Numeric_BucketCapacity.Value
@@ -143,8 +143,8 @@ Partial Public Class frmSystemSetup
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Serial Port Read Error")
-            If (pastWriter Is Nothing) = False And pastWriter.IsOpen = True Then
-                pastWriter.Close()
+            If (ComPort Is Nothing) = False And ComPort.IsOpen = True Then
+                ComPort.Close()
             End If
         End Try
     End Sub
@@ -255,16 +255,16 @@ Partial Public Class frmSystemSetup
 
             Me.Cursor = Cursors.Default
 
-            Dim readBufferl(2) As Byte
-            ComPort.Read(readBufferl, 0, 2)
+            Dim readBuffer(2) As Byte
+            ComPort.Read(readBuffer, 0, 2)
 
             ComPort.Close()
 
-            MSB = readBufferl(0)
-            LSB = readBufferl(1)
-            LSB1 = MSB.ToString("X")
-            MSB1 = LSB.ToString("X2")
-            total = Integer.Parse(LSB1 & MSB1, System.Globalization.NumberStyles.HexNumber)
+            MSB = readBuffer(0)
+            LSB = readBuffer(1)
+            MSB1 = MSB.ToString("X")
+            LSB1 = LSB.ToString("X2")
+            total = Integer.Parse(MSB1 & LSB1, System.Globalization.NumberStyles.HexNumber)
             'Then calculate
 
             ActualCapacity = Numeric_BucketCapacity.Value
@@ -312,7 +312,7 @@ Partial Public Class frmSystemSetup
 
         Dim myDir As String = System.IO.Path.GetDirectoryName( _
                   System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Dim pastWriter As New SerialPort
+        Dim ComPort As New SerialPort
         Dim DS As DataSet
         Dim abAddress(3) As Byte
         Dim PollAddress As String
@@ -331,7 +331,7 @@ Partial Public Class frmSystemSetup
             c = DS1.Tables(0).Rows.Count
             For d = 0 To (c - 1)
                 If PollAddress = DS1.Tables(0).Rows(d).Item(0) Then
-                    pastWriter.PortName = DS1.Tables(0).Rows(d).Item(2)
+                    ComPort.PortName = DS1.Tables(0).Rows(d).Item(2)
                 End If
             Next
             timerReader.Close()
@@ -349,12 +349,12 @@ Partial Public Class frmSystemSetup
             abAddress(2) = Convert.ToInt32(PollAddress.Substring(4, 2), 16)
 
             'Once open close it 
-            pastWriter.Open()
-            pastWriter.DiscardInBuffer()
-            pastWriter.DiscardOutBuffer()
-            pastWriter.BaudRate = 2400
-            pastWriter.Parity = Parity.None
-            pastWriter.StopBits = StopBits.One
+            ComPort.Open()
+            ComPort.DiscardInBuffer()
+            ComPort.DiscardOutBuffer()
+            ComPort.BaudRate = 2400
+            ComPort.Parity = Parity.None
+            ComPort.StopBits = StopBits.One
             Dim writeBuffer() As Byte = New Byte(4) {}
             writeBuffer(0) = abAddress(0)
             writeBuffer(1) = abAddress(1)
@@ -362,14 +362,14 @@ Partial Public Class frmSystemSetup
             writeBuffer(3) = &H90
             writeBuffer(4) = 0
 
-            pastWriter.Write(writeBuffer, 0, 5)
+            ComPort.Write(writeBuffer, 0, 5)
 
-            pastWriter.Close()
+            ComPort.Close()
             ' The reader is closed on both paths here, which the reading methods do not do.
             reader.Close()
         Catch ex As Exception
             reader.Close()
-            If pastWriter.IsOpen Then pastWriter.Close()
+            If ComPort.IsOpen Then ComPort.Close()
             MessageBox.Show(ex.Message, "Serial Port write Error")
 
         End Try
@@ -388,20 +388,18 @@ Partial Public Class frmSystemSetup
 
         'pass the address of the sensor so that we can pic or specify which file to write to in outer loop
 
-        Dim pastWriter As New SerialPort
+        Dim ComPort As New SerialPort
         Dim abAddress(3) As Byte
-        Dim PollAddress As String
 
         ' The timer's address and port, as Timers.xml lists them, come from the caller.
-        PollAddress = TimerID
-        pastWriter.PortName = TimerPort
+        ComPort.PortName = TimerPort
 
         'Get the address
 
         Try
-            abAddress(0) = Convert.ToInt32(PollAddress.Substring(0, 2), 16)
-            abAddress(1) = Convert.ToInt32(PollAddress.Substring(2, 2), 16)
-            abAddress(2) = Convert.ToInt32(PollAddress.Substring(4, 2), 16)
+            abAddress(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
+            abAddress(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
+            abAddress(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
         Catch ex As Exception
             ' If parsing fails, nothing is sent: the frames would carry no timer's address.
             Main1.WriteLogFile(" ERROR: " + ex.Message)
@@ -418,12 +416,12 @@ Partial Public Class frmSystemSetup
             'create byte array of data
             'set it open 
             'write to the port the for pumps
-            pastWriter.Open()
-            pastWriter.DiscardInBuffer()
-            pastWriter.DiscardOutBuffer()
-            pastWriter.BaudRate = 2400
-            pastWriter.Parity = Parity.None
-            pastWriter.StopBits = StopBits.One
+            ComPort.Open()
+            ComPort.DiscardInBuffer()
+            ComPort.DiscardOutBuffer()
+            ComPort.BaudRate = 2400
+            ComPort.Parity = Parity.None
+            ComPort.StopBits = StopBits.One
             ' Each pump frame is indexes 0 to 44, 45 bytes, as UpDateTimer sends; index 45 is never
             ' assigned or sent.
             Dim writeBuffer As Byte() = New Byte(45) {}
@@ -446,14 +444,14 @@ Partial Public Class frmSystemSetup
             writeBuffer(32) = 1
             writeBuffer(33) = 1
 
-            pastWriter.Write(writeBuffer, 0, 45)
-            pastWriter.Close()
+            ComPort.Write(writeBuffer, 0, 45)
+            ComPort.Close()
             ' The port is closed and there is a two-second pause between frames, so each frame is
             ' sent on its own.
             System.Threading.Thread.Sleep(2000)
 
             ' ''Second Pump
-            pastWriter.Open()
+            ComPort.Open()
             writeBuffer(0) = abAddress(0)
             writeBuffer(1) = abAddress(1)
             writeBuffer(2) = abAddress(2)
@@ -465,13 +463,13 @@ Partial Public Class frmSystemSetup
             writeBuffer(32) = 1
             writeBuffer(33) = 1
 
-            pastWriter.Write(writeBuffer, 0, 45)
+            ComPort.Write(writeBuffer, 0, 45)
 
-            pastWriter.Close()
+            ComPort.Close()
             System.Threading.Thread.Sleep(2000)
 
             ''Third Pump
-            pastWriter.Open()
+            ComPort.Open()
             writeBuffer(0) = abAddress(0)
             writeBuffer(1) = abAddress(1)
             writeBuffer(2) = abAddress(2)
@@ -483,15 +481,15 @@ Partial Public Class frmSystemSetup
             writeBuffer(32) = 1
             writeBuffer(33) = 1
 
-            pastWriter.Write(writeBuffer, 0, 45)
+            ComPort.Write(writeBuffer, 0, 45)
 
-            pastWriter.Close()
+            ComPort.Close()
             System.Threading.Thread.Sleep(2000)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Serial Port write Error")
             Main1.WriteLogFile("Serial Port write Error when - initialize timer - " + ex.Message)
-            If (pastWriter Is Nothing) = False And pastWriter.IsOpen = True Then
-                pastWriter.Close()
+            If (ComPort Is Nothing) = False And ComPort.IsOpen = True Then
+                ComPort.Close()
             End If
         End Try
         frmInitializeTimer.Close()

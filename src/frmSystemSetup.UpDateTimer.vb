@@ -1,8 +1,5 @@
-Imports System.IO
-Imports System.Reflection
 Imports System.IO.Ports
 Imports System.Threading
-Imports System.Xml
 
 Partial Public Class frmSystemSetup
     Inherits System.Windows.Forms.Form
@@ -16,17 +13,9 @@ Partial Public Class frmSystemSetup
     ''' </summary>
     Private Sub UpDateTimer(ByVal TimerID, ByVal TimerPort, ByVal ProgramA, ByVal ProgramB, ByVal ProgramC, ByVal ProgramType, ByVal DelayMin, ByVal DelaySec, ByVal WeeklyBits, ByVal PumpStart, ByVal MasterValve, ByVal WaterEvery, ByVal StartIn)
 
-        Dim st9() As Byte
+        Dim abAddress(3) As Byte
 
-        Dim XMLPath = Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location)
         Dim TimerSerialPort As New System.IO.Ports.SerialPort
-
-        ReDim st9(3)
-        
-        Dim sXML As XmlReader = XmlReader.Create(XMLPath & "\SystemSetup.xml", New XmlReaderSettings())
-        Dim ds As New DataSet
-
-        ds.ReadXml(sXML)
 
         TimerSerialPort.PortName = TimerPort
 
@@ -34,9 +23,9 @@ Partial Public Class frmSystemSetup
         Try
             ' TimerID must have at least six hex characters. They become the three address bytes
             ' that open every frame, and a shorter string throws, so that frame is skipped.
-            st9(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
-            st9(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
-            st9(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
+            abAddress(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
+            abAddress(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
+            abAddress(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
 
 
             TimerSerialPort.Open()
@@ -52,14 +41,11 @@ Partial Public Class frmSystemSetup
             TimerSerialPort.StopBits = StopBits.One
 
             Dim Buff(12) As Byte
-            Buff(0) = st9(0)
-            Buff(1) = st9(1)
-            Buff(2) = st9(2)
             Dim dt As System.DateTime
             dt = Date.Now()
-            Buff(0) = st9(0)
-            Buff(1) = st9(1)
-            Buff(2) = st9(2)
+            Buff(0) = abAddress(0)
+            Buff(1) = abAddress(1)
+            Buff(2) = abAddress(2)
             Buff(3) = &H20
             ' 8 matches the count of bytes that follow, indices 5 to 12.
             Buff(4) = &H8
@@ -90,9 +76,9 @@ Partial Public Class frmSystemSetup
         End Try
 
         Try
-            st9(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
-            st9(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
-            st9(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
+            abAddress(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
+            abAddress(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
+            abAddress(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
 
 
             TimerSerialPort.Open()
@@ -105,9 +91,9 @@ Partial Public Class frmSystemSetup
             TimerSerialPort.StopBits = StopBits.One
 
             Dim Buff2(44) As Byte
-            Buff2(0) = st9(0)
-            Buff2(1) = st9(1)
-            Buff2(2) = st9(2)
+            Buff2(0) = abAddress(0)
+            Buff2(1) = abAddress(1)
+            Buff2(2) = abAddress(2)
             ' The three program frames differ only in this byte and in the times taken from the
             ' matching program array.
             Buff2(3) = &H14
@@ -192,9 +178,9 @@ Partial Public Class frmSystemSetup
 
         'Program driver 2 channe data
         Try
-            st9(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
-            st9(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
-            st9(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
+            abAddress(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
+            abAddress(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
+            abAddress(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
 
 
             TimerSerialPort.Open()
@@ -207,9 +193,9 @@ Partial Public Class frmSystemSetup
             TimerSerialPort.StopBits = StopBits.One
 
             Dim Buff2(44) As Byte
-            Buff2(0) = st9(0)
-            Buff2(1) = st9(1)
-            Buff2(2) = st9(2)
+            Buff2(0) = abAddress(0)
+            Buff2(1) = abAddress(1)
+            Buff2(2) = abAddress(2)
             Buff2(3) = &H15
             Buff2(4) = 40
             Buff2(5) = 0
@@ -283,9 +269,9 @@ Partial Public Class frmSystemSetup
 
         'Program the driver 3 channel data
         Try
-            st9(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
-            st9(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
-            st9(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
+            abAddress(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
+            abAddress(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
+            abAddress(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
 
 
             TimerSerialPort.Open()
@@ -298,9 +284,9 @@ Partial Public Class frmSystemSetup
             TimerSerialPort.StopBits = StopBits.One
 
             Dim Buff2(44) As Byte
-            Buff2(0) = st9(0)
-            Buff2(1) = st9(1)
-            Buff2(2) = st9(2)
+            Buff2(0) = abAddress(0)
+            Buff2(1) = abAddress(1)
+            Buff2(2) = abAddress(2)
             Buff2(3) = &H16
             Buff2(4) = 40
             Buff2(5) = 0
@@ -371,8 +357,6 @@ Partial Public Class frmSystemSetup
         End Try
 
         Thread.Sleep(2000)
-
-        sXML.Close()
 
     End Sub
 
