@@ -18,12 +18,12 @@ Public Class frmClearAllTimers
             Exit Sub
         Else
             Dim cPath As String
-            Dim TimerName As String
+            Dim TimerID As String
             ' Kept disabled for the whole run so a second click cannot start another pass while
             ' the loop blocks the UI thread.
             btnStartClear.Enabled = False
             cPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-            TimerName = "" 'timer id
+            TimerID = "" 'timer id
             ' One SerialPort is reused for every timer; only PortName changes per row, so it must
             ' be closed before the next row's PortName is set.
             Dim Com1 As New System.IO.Ports.SerialPort
@@ -37,7 +37,7 @@ Public Class frmClearAllTimers
                 Dim DsTimers As New DataSet
                 DsTimers.ReadXml(xmlTimers) ' read in data from the XML file
                 Dim TimerCount As Integer
-                ' Only the first table is read: column 0 holds the timer name and column 2 the COM
+                ' Only the first table is read: column 0 holds the timer ID and column 2 the COM
                 ' port name.
                 TimerCount = DsTimers.Tables(0).Rows.Count 'find out how many timers exist
                 'this is local to send out records only
@@ -50,15 +50,15 @@ Public Class frmClearAllTimers
                     ProgressBar1.Maximum = TimerCount * 3
                     ProgressBar1.Value = 0
                     For iCtr = 0 To TimerCount - 1
-                        ' The name must start with at least six hex digits; each pair becomes one
-                        ' header byte, e.g. "0A1B2C" gives 10, 27, 44. A shorter or non-hex name
+                        ' The ID must start with at least six hex digits; each pair becomes one
+                        ' header byte, e.g. "0A1B2C" gives 10, 27, 44. A shorter or non-hex ID
                         ' throws here, before the Try, so the per-timer handler does not catch it.
-                        TimerName = DsTimers.Tables(0).Rows(iCtr).Item(0) 'get timer name from first column
+                        TimerID = DsTimers.Tables(0).Rows(iCtr).Item(0) 'get timer ID from first column
                         Com1.PortName = Convert.ToString((DsTimers.Tables(0).Rows(iCtr).Item(2))) 'getting timer com port name from 3rd column
                         ''setup the header
-                        cmdMsg(0) = Convert.ToInt32(TimerName.Substring(0, 2), 16)
-                        cmdMsg(1) = Convert.ToInt32(TimerName.Substring(2, 2), 16)
-                        cmdMsg(2) = Convert.ToInt32(TimerName.Substring(4, 2), 16)
+                        cmdMsg(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
+                        cmdMsg(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
+                        cmdMsg(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
                         ' A failure on one timer is shown and logged, and the loop moves on to the
                         ' next timer; any frames left for that timer are not sent and their
                         ' progress steps are skipped.
@@ -129,7 +129,7 @@ Public Class frmClearAllTimers
                             System.Threading.Thread.Sleep(2000)
                             ProgressBar1.Value = ProgressBar1.Value + 1
                             ' Written only when every frame for this timer was sent.
-                            Main1.WriteLogFile("Initalized Timer: " & TimerName & " Programs A/B/C cleared")
+                            Main1.WriteLogFile("Initalized Timer: " & TimerID & " Programs A/B/C cleared")
 
                         Catch Ex As Exception
                             MessageBox.Show(Ex.Message, "Serial Port write Error")
@@ -148,12 +148,12 @@ Public Class frmClearAllTimers
                     ProgressBar1.Maximum = TimerCount * 4
                     ProgressBar1.Value = 0
                     For iCtr = 0 To TimerCount - 1
-                        TimerName = DsTimers.Tables(0).Rows(iCtr).Item(0) 'get timer name from first column
+                        TimerID = DsTimers.Tables(0).Rows(iCtr).Item(0) 'get timer ID from first column
                         Com1.PortName = Convert.ToString((DsTimers.Tables(0).Rows(iCtr).Item(2))) 'getting timer com port name from 3rd column
                         ''setup the header
-                        cmdMsg(0) = Convert.ToInt32(TimerName.Substring(0, 2), 16)
-                        cmdMsg(1) = Convert.ToInt32(TimerName.Substring(2, 2), 16)
-                        cmdMsg(2) = Convert.ToInt32(TimerName.Substring(4, 2), 16)
+                        cmdMsg(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
+                        cmdMsg(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
+                        cmdMsg(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
                         Try
                             Com1.Open()
                             Com1.DiscardInBuffer()
@@ -235,7 +235,7 @@ Public Class frmClearAllTimers
                             Com1.Close()
                             System.Threading.Thread.Sleep(2000)
                             ProgressBar1.Value = ProgressBar1.Value + 1
-                            Main1.WriteLogFile("Initalized Timer: " & TimerName & " Programs A/B/C/D cleared")
+                            Main1.WriteLogFile("Initalized Timer: " & TimerID & " Programs A/B/C/D cleared")
 
                         Catch Ex As Exception
                             MessageBox.Show(Ex.Message, "Serial Port write Error")
@@ -251,12 +251,12 @@ Public Class frmClearAllTimers
                     ProgressBar1.Maximum = TimerCount * 1
                     ProgressBar1.Value = 0
                     For iCtr = 0 To TimerCount - 1
-                        TimerName = DsTimers.Tables(0).Rows(iCtr).Item(0) 'get timer name from first column
+                        TimerID = DsTimers.Tables(0).Rows(iCtr).Item(0) 'get timer ID from first column
                         Com1.PortName = Convert.ToString((DsTimers.Tables(0).Rows(iCtr).Item(2))) 'getting timer com port name from 3rd column
                         ''setup the header
-                        cmdMsg(0) = Convert.ToInt32(TimerName.Substring(0, 2), 16)
-                        cmdMsg(1) = Convert.ToInt32(TimerName.Substring(2, 2), 16)
-                        cmdMsg(2) = Convert.ToInt32(TimerName.Substring(4, 2), 16)
+                        cmdMsg(0) = Convert.ToInt32(TimerID.Substring(0, 2), 16)
+                        cmdMsg(1) = Convert.ToInt32(TimerID.Substring(2, 2), 16)
+                        cmdMsg(2) = Convert.ToInt32(TimerID.Substring(4, 2), 16)
                         Try
                             Com1.Open()
                             Com1.DiscardInBuffer()
@@ -283,7 +283,7 @@ Public Class frmClearAllTimers
                             Com1.Close()
                             System.Threading.Thread.Sleep(2000)
                             ProgressBar1.Value = ProgressBar1.Value + 1
-                            Main1.WriteLogFile("Initalized Timer: " & TimerName & " Program D cleared")
+                            Main1.WriteLogFile("Initalized Timer: " & TimerID & " Program D cleared")
 
                         Catch Ex As Exception
                             MessageBox.Show(Ex.Message, "Serial Port write Error")
