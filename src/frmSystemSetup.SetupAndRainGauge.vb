@@ -20,7 +20,6 @@ Partial Public Class frmSystemSetup
         Dim FirstDate As Date
         Dim SFirstDate As String
         Dim Da_s As String = ""
-        Dim EventTime As Date = Date.Now
 
 
         If File.Exists(FilePath & "\XMLFiles\Timers.xml") Then
@@ -30,7 +29,7 @@ Partial Public Class frmSystemSetup
             cbRainGauge.Items.Clear()
             Dim trows As Integer = If(TimerDataSet.Tables.Count > 0, TimerDataSet.Tables(0).Rows.Count, 0)
             For i As Integer = 0 To trows - 1
-                ' Column 0 holds the timer name. The list must be filled before the saved name is
+                ' Column 0 holds the timer ID. The list must be filled before the saved ID is
                 ' assigned to SelectedItem, or the selection does not take.
                 cbRainGauge.Items.Add(TimerDataSet.Tables(0).Rows(i)(0))
             Next
@@ -56,7 +55,6 @@ Partial Public Class frmSystemSetup
             ' example, a date saved three days ago gives 3. The last two arguments only affect
             ' week intervals, not "d".
             Dim difference As Integer = DateDiff("d", SFirstDate, SecondDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
-            Dim countdown As Integer = difference
             CheckBox_EnableSchedule.Checked = SystemSetupDataset.Tables(0).Rows(0)(2)
             CheckBox_Startwithwindows.Checked = SystemSetupDataset.Tables(0).Rows(0)(3)
 
@@ -83,12 +81,7 @@ Partial Public Class frmSystemSetup
             '***************************************************************************
             'shift group source 
             '***************************************************************************
-            Dim EndDate As Integer
-
-            EndDate = difference
-
             'to shift
-            Dim newSource As Integer
             ' With no day elapsed, Groups.xml is left untouched.
             If difference <> 0 Then
                 If File.Exists(FilePath & "\XMLFiles\Groups.xml") Then
@@ -102,27 +95,23 @@ Partial Public Class frmSystemSetup
                     For i As Integer = 0 To rows - 1
                         Dim curSource As Integer
                         curSource = SelectedGroupsDataset.Tables(0).Rows(i)(8)
-                        newSource = curSource
                         ' Column 8 steps back once per elapsed day and wraps to column 7 minus 1
                         ' below zero. For example, column 7 = 3 and column 8 = 1 over 4 days goes
                         ' 0, 2, 1, 0, so 0 is stored.
-                        For j As Integer = 0 To EndDate - 1
+                        For j As Integer = 0 To difference - 1
                             curSource = curSource - 1
                             If curSource < 0 Then
                                 curSource = SelectedGroupsDataset.Tables(0).Rows(i)(7) - 1
                             End If
-                            newSource = curSource
                         Next
-                        SelectedGroupsDataset.Tables(0).Rows(i)(8) = newSource
+                        SelectedGroupsDataset.Tables(0).Rows(i)(8) = curSource
                     Next
 
-                    Dim NewGroupDataset As DataSet = New DataSet()
-                    NewGroupDataset = SelectedGroupsDataset
                     ' The reader still holds Groups.xml open, so it must be closed before WriteXml
                     ' writes to the same path.
                     xmlFileReader_Group.Close()
-                    NewGroupDataset.WriteXml(FilePath & "\XMLFiles\Groups.xml", XmlWriteMode.IgnoreSchema)
-                    NewGroupDataset.Dispose()
+                    SelectedGroupsDataset.WriteXml(FilePath & "\XMLFiles\Groups.xml", XmlWriteMode.IgnoreSchema)
+                    SelectedGroupsDataset.Dispose()
                     DateTimePicker1.Value = cDa_s
                 End If
             End If
@@ -248,7 +237,7 @@ Partial Public Class frmSystemSetup
         Dim SystemSetupxmlFileReader As XmlReader = XmlReader.Create(FilePath & "\SystemSetup.xml", New XmlReaderSettings())
         Dim SystemSetupDataset As DataSet = New DataSet()
         SystemSetupDataset.ReadXml(SystemSetupxmlFileReader)
-        ' Column 10 is RainGaugeTimer, the name of the timer the gauge is wired to.
+        ' Column 10 is RainGaugeTimer, the ID of the timer the gauge is wired to.
         stimer = SystemSetupDataset.Tables(0).Rows(0)(10)
 
 
@@ -264,7 +253,7 @@ Partial Public Class frmSystemSetup
             TimerDataSet.ReadXml(xmlFileReader_Timer)
             Dim trows As Integer = TimerDataSet.Tables(0).Rows.Count
             For i As Integer = 0 To trows - 1
-                ' The name is matched against column 0, and column 2 supplies the port. With no
+                ' The ID is matched against column 0, and column 2 supplies the port. With no
                 ' match PortName keeps its default, so Open below can fail into the Catch.
                 If stimer = TimerDataSet.Tables(0).Rows(i)(0) Then
                     sp1.PortName = TimerDataSet.Tables(0).Rows(i)(2)
@@ -279,8 +268,8 @@ Partial Public Class frmSystemSetup
         End If
 
         Try
-            ' The first six characters of the saved timer name are read as three hex bytes that
-            ' start every command frame. A shorter or non-hex name throws and is reported by the
+            ' The first six characters of the saved timer ID are read as three hex bytes that
+            ' start every command frame. A shorter or non-hex ID throws and is reported by the
             ' Catch.
             inp(0) = Convert.ToInt32(stimer.Substring(0, 2), 16)
             inp(1) = Convert.ToInt32(stimer.Substring(2, 2), 16)

@@ -6,14 +6,14 @@ Partial Public Class frmSystemSetup
     Private Sub btnKdata_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKdata.Click
 
         ' The file goes beside the running program, not in the working directory.
-        Dim an As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
+        Dim myDir As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         Dim fileAndPath As String
         Dim FileNm As String = "ks.csv"
-        fileAndPath = an + "\" + FileNm
+        fileAndPath = myDir + "\" + FileNm
 
         ' CreateText replaces any existing ks.csv, so each click resets every factor to these
         ' defaults.
-        Dim writer As TextWriter = File.CreateText(an + "\ks.csv")
+        Dim writer As TextWriter = File.CreateText(fileAndPath)
 
         ' Each row holds a grass type and then twelve monthly factors.
         writer.WriteLine("Cool Season Grass,0.80,0.80,0.80,0.80,0.80,0.80,0.80,0.80,0.80,0.80,0.80,0.80")

@@ -98,9 +98,6 @@ Partial Public Class frmSystemSetup
         Dim files() As String
 
         Dim SearchPattern As String = "ET Standard.exe"
-        Dim dir As String = Application.StartupPath
-
-        Dim Version As String = Application.ProductVersion
 
         startupfolder = Environment.GetFolderPath(Environment.SpecialFolder.Startup)
         If startupfolder <> "" Then files = System.IO.Directory.GetFiles(startupfolder, SearchPattern)
