@@ -12,7 +12,7 @@ Public Class frmPlantSpecies
     '    The DataGridView offers a display of the data in "ks.xml" and lets the user
     '    edit the monthly values and add new plant species.
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPlantSpecies_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim myPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         If File.Exists(myPath & "\ks.xml") Then
 
@@ -58,10 +58,9 @@ Public Class frmPlantSpecies
 
             ' The xml file is stored in the same directory as the compiled application
 
-            Dim dt As DataTable = New DataTable()
             ' Works only while DataSource is the DataTable set by Load or Add New; anything else
             ' fails into the Catch.
-            dt = DataGridView1.DataSource
+            Dim dt As DataTable = DataGridView1.DataSource
             ' Overwrites ks.xml with every row now in the grid, including species added but not
             ' yet saved.
             dt.WriteXml(mSystemDataPath & "\" & "ks.xml")
@@ -113,19 +112,17 @@ Public Class frmPlantSpecies
         If File.Exists(myPath & "\ks.xml") Then
 
             Dim ksSet As DataSet = CType(DataGridView1.DataSource, DataTable).DataSet.Copy()
-            Dim myDataTable As New DataTable()
+            Dim myDataTable As DataTable = ksSet.Tables(0)
 
-            myDataTable = ksSet.Tables(0)
-
-            Dim myStr As String = Me.tbPlantSpieces.Text()
-            If myStr.Trim() = "" Then
+            Dim speciesName As String = Me.tbPlantSpieces.Text()
+            If speciesName.Trim() = "" Then
                 MsgBox("Please type a name for the new Plant Species.")
                 Return
             End If
-            Dim growerCount As Integer = ksSet.Tables(0).Rows.Count
-            For index As Integer = 0 To growerCount - 1
+            Dim speciesCount As Integer = ksSet.Tables(0).Rows.Count
+            For index As Integer = 0 To speciesCount - 1
                 ' Exact match against column 0 of each row.
-                If myStr = ksSet.Tables(0).Rows(index).Item(0) Then
+                If speciesName = ksSet.Tables(0).Rows(index).Item(0) Then
                     MsgBox("Your currently selected Plant Species is already in use." & vbNewLine & vbNewLine & "Please pick a different name.")
                     ksSet.Clear()
                     myDataTable.Clear()
