@@ -15,10 +15,10 @@ Public Class frmAddNewTimer
     ''' </summary>
     Private Sub txtTimerID_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTimerID.KeyDown
         'Only allow valid key values. 
-        If (e.KeyValue > 47 And e.KeyValue < 58 And Not e.Shift) Or _
+        If (e.KeyValue >= Keys.D0 And e.KeyValue <= Keys.D9 And Not e.Shift) Or _
             e.KeyCode = Keys.Back Or _
-            (e.KeyValue > 64 And e.KeyValue < 71) Or _
-            (e.KeyValue > 95 And e.KeyValue < 106) _
+            (e.KeyValue >= Keys.A And e.KeyValue <= Keys.F) Or _
+            (e.KeyValue >= Keys.NumPad0 And e.KeyValue <= Keys.NumPad9) _
        Then
             ' Do nothing:
         Else

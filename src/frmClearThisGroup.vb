@@ -7,9 +7,9 @@ Imports System.IO
 Public Class frmClearThisGroup
 
     Private Sub btnStartClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartClear.Click
-        Dim x As Integer
-        x = MsgBox("Are you sure that you want to clear Timer program information?", MsgBoxStyle.Critical + vbYesNo + vbSystemModal, "ET Standard asks")
-        If x = vbNo Then Exit Sub
+        Dim response As Integer
+        response = MsgBox("Are you sure that you want to clear Timer program information?", MsgBoxStyle.Critical + vbYesNo + vbSystemModal, "ET Standard asks")
+        If response = vbNo Then Exit Sub
         btnStartClear.Enabled = False
 
         Dim bytearrayint(3) As Byte

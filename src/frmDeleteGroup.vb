@@ -13,7 +13,7 @@ Public Class frmDeleteGroup
         Next
         ' An empty text is what the delete click checks to refuse deleting when no groups exist.
         If cmbListOfGroups.Items.Count > 0 Then
-            cmbListOfGroups.Text = CType(cmbListOfGroups.Items(0), String)
+            cmbListOfGroups.Text = cmbListOfGroups.Items(0)
         Else
             cmbListOfGroups.Text = ""
         End If
