@@ -384,18 +384,18 @@ Partial Public Class frmSystemSetup
 
             sp1.Read(ReadData, 0, 2)
             sp1.Close()
-            Dim value0 As Integer
-            Dim value1 As Integer
-            value0 = ReadData(0)
-            value1 = ReadData(1)
-            Dim str0 As String
-            Dim str1 As String
-            str0 = value0.ToString("X")
+            Dim MSB As Integer
+            Dim LSB As Integer
+            MSB = ReadData(0)
+            LSB = ReadData(1)
+            Dim MSB1 As String
+            Dim LSB1 As String
+            MSB1 = MSB.ToString("X")
             ' The high byte is not padded and the low byte is padded to two digits, so the joined
             ' hex equals high * 256 + low. For example, 01 and 0A give "10A", which is 266 tips.
-            str1 = value1.ToString("X2")
+            LSB1 = LSB.ToString("X2")
 
-            Dim decValue As Integer = Integer.Parse(str0 & str1, _
+            Dim decValue As Integer = Integer.Parse(MSB1 & LSB1, _
                                     System.Globalization.NumberStyles.HexNumber)
             Dim Bucket_Capacity As Decimal = Numeric_BucketCapacity.Value
             Dim Bucket_EffectiveRate As Decimal = Numeric_EffectiveRate.Value
