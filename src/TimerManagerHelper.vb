@@ -126,7 +126,7 @@ Public Class TimerManagerHelper
     ''' </summary>
     Public Function GetTimerById(ByVal aTimerId_in As String) As String
 
-        Dim timerId As String = ""
+        Dim timerInfo As String = ""
 
         PrepareTimersXMLFile()
 
@@ -140,29 +140,29 @@ Public Class TimerManagerHelper
             If currentTimer.ChildNodes.Item(0).ChildNodes.Item(0).Value.Equals(aTimerId_in) Then
 
                 If currentTimer.ChildNodes(0).ChildNodes.Count > 0 Then
-                    timerId = currentTimer.ChildNodes.Item(0).ChildNodes.Item(0).Value + ", "
+                    timerInfo = currentTimer.ChildNodes.Item(0).ChildNodes.Item(0).Value + ", "
                 Else
-                    timerId = timerId + ", "
+                    timerInfo = timerInfo + ", "
                 End If
 
                 If currentTimer.ChildNodes(1).ChildNodes.Count > 0 Then
-                    timerId = timerId + currentTimer.ChildNodes.Item(1).ChildNodes.Item(0).Value + ", "
+                    timerInfo = timerInfo + currentTimer.ChildNodes.Item(1).ChildNodes.Item(0).Value + ", "
                 Else
-                    timerId = timerId + ", "
+                    timerInfo = timerInfo + ", "
                 End If
 
                 If currentTimer.ChildNodes(2).ChildNodes.Count > 0 Then
-                    timerId = timerId + currentTimer.ChildNodes.Item(2).ChildNodes.Item(0).Value + ", "
+                    timerInfo = timerInfo + currentTimer.ChildNodes.Item(2).ChildNodes.Item(0).Value + ", "
                 Else
-                    timerId = timerId + ""
+                    timerInfo = timerInfo + ""
                 End If
 
-                Return timerId
+                Return timerInfo
 
             End If
         Next
 
-        Return timerId
+        Return timerInfo
     End Function
 
     ''' <summary>

@@ -180,14 +180,14 @@ Partial Public Class frmSystemSetup
             FactorKeys(6) = dsTS.Tables(0).Rows(0)(101)
             FactorKeys(7) = dsTS.Tables(0).Rows(0)(102)
             FactorKeys(8) = dsTS.Tables(0).Rows(0)(103)
-            Dim iRecordsetCounter3 As Integer
-            iRecordsetCounter3 = dsKs.Tables(0).Rows.Count
+            Dim RecordsetCount As Integer
+            RecordsetCount = dsKs.Tables(0).Rows.Count
 
             Dim CurrentMonth As Integer = DateTime.Now.Month
 
             For iCounter = 1 To 8
                 Ks(iCounter) = 0
-                For iRecordsetCounter = 0 To iRecordsetCounter3 - 1
+                For iRecordsetCounter = 0 To RecordsetCount - 1
                     ' Ks stays 0 unless the station's column 56 to 63 is "1". ks.xml column 0 is
                     ' the key and columns 1 to 12 are monthly values picked by the current month.
                     ' The last matching row wins.
@@ -216,11 +216,11 @@ Partial Public Class frmSystemSetup
                 Dim KmcKdReader As XmlReader = XmlReader.Create(Path + "\KmcKd.xml", New XmlReaderSettings())
                 Dim KmcKd As New DataSet
                 KmcKd.ReadXml(KmcKdReader)
-                iRecordsetCounter3 = KmcKd.Tables(2).Rows.Count
+                RecordsetCount = KmcKd.Tables(2).Rows.Count
 
                 For iCounter = 1 To 8
                     Kmc(iCounter) = 0
-                    For iRecordsetCounter = 0 To iRecordsetCounter3 - 1
+                    For iRecordsetCounter = 0 To RecordsetCount - 1
                         If FactorKeys(iCounter).ToString() = KmcKd.Tables(2).Rows(iRecordsetCounter)(0) Then
                             Kmc(iCounter) = KmcKd.Tables(2).Rows(iRecordsetCounter)(1)  'Get Kmc from KmcKD file instead of ks file
                         End If
@@ -236,11 +236,11 @@ Partial Public Class frmSystemSetup
                 FactorKeys(7) = dsTS.Tables(0).Rows(0)(94)
                 FactorKeys(8) = dsTS.Tables(0).Rows(0)(95)
 
-                iRecordsetCounter3 = KmcKd.Tables(1).Rows.Count
+                RecordsetCount = KmcKd.Tables(1).Rows.Count
 
                 For iCounter = 1 To 8
                     Kd(iCounter) = 0
-                    For iRecordsetCounter = 0 To iRecordsetCounter3 - 1
+                    For iRecordsetCounter = 0 To RecordsetCount - 1
                         If FactorKeys(iCounter).ToString() = KmcKd.Tables(1).Rows(iRecordsetCounter)(0) Then
                             Kd(iCounter) = KmcKd.Tables(1).Rows(iRecordsetCounter)(1)
                         End If
